@@ -1,0 +1,291 @@
+Partial Public Class CenterDS
+    Inherits System.Data.DataSet
+    
+    Partial Public Class istCenterDataTable
+        Inherits System.Data.DataTable
+        
+        ''' <summary>
+        ''' Rebinds every cached column field to the DataColumn now held in this table's Columns
+        ''' collection, looked up by name. After the table is built or loaded, the collection can
+        ''' hold different column objects from the ones the fields last pointed at. This method
+        ''' therefore has to run again whenever the columns are replaced. Otherwise the typed
+        ''' accessors would keep reading and writing columns that no longer belong to this table.
+        ''' </summary>
+        Friend Sub InitVars()
+            ' Each string is the lookup key and must equal the ColumnName the table was built
+            ' with. The field name and the key are separate: renaming one does not rename the
+            ' other. An unknown key does not throw here, because the collection indexer returns
+            ' Nothing. The field then stays Nothing, and the failure shows up only when that
+            ' column is first used. Every statement stands alone, so the order of these
+            ' assignments has no meaning and a new column can go anywhere in the list.
+            Me.columncenter_UniId = MyBase.Columns("center_UniId")
+            Me.columncenter_TechId = MyBase.Columns("center_TechId")
+            Me.columncenter_SysActive = MyBase.Columns("center_SysActive")
+            Me.columncenter_MiteNia_UniId = MyBase.Columns("center_MiteNia_UniId")
+            Me.columncenter_trag_UniId = MyBase.Columns("center_trag_UniId")
+            Me.columncenter_Name = MyBase.Columns("center_Name")
+            Me.columncenter_ShortName = MyBase.Columns("center_ShortName")
+            Me.columncenter_PostCode = MyBase.Columns("center_PostCode")
+            Me.columncenter_City = MyBase.Columns("center_City")
+            Me.columncenter_Address = MyBase.Columns("center_Address")
+            Me.columncenter_Country = MyBase.Columns("center_Country")
+            Me.columncenter_BillPostCode = MyBase.Columns("center_BillPostCode")
+            Me.columncenter_BillCity = MyBase.Columns("center_BillCity")
+            Me.columncenter_BillAddress = MyBase.Columns("center_BillAddress")
+            Me.columncenter_Telephone = MyBase.Columns("center_Telephone")
+            Me.columncenter_Fax = MyBase.Columns("center_Fax")
+            Me.columncenter_Email = MyBase.Columns("center_Email")
+            Me.columncenter_Web = MyBase.Columns("center_Web")
+            Me.columncenter_TaxNumber = MyBase.Columns("center_TaxNumber")
+            Me.columncenter_EUTaxNumber = MyBase.Columns("center_EUTaxNumber")
+            Me.columncenter_Licence = MyBase.Columns("center_Licence")
+            Me.columncenter_Date = MyBase.Columns("center_Date")
+            Me.columncenter_InvoiceCopy = MyBase.Columns("center_InvoiceCopy")
+            Me.columncenter_InvoiceDeadLine = MyBase.Columns("center_InvoiceDeadLine")
+            Me.columncenter_GeneralProfit = MyBase.Columns("center_GeneralProfit")
+            Me.columncenter_ModifyFee = MyBase.Columns("center_ModifyFee")
+            Me.columncenter_CancelFee = MyBase.Columns("center_CancelFee")
+            Me.columncenter_StornoFee = MyBase.Columns("center_StornoFee")
+            Me.columncenter_StornoNone = MyBase.Columns("center_StornoNone")
+            Me.columncenter_StornoInc = MyBase.Columns("center_StornoInc")
+            Me.columncenter_StornoAdd = MyBase.Columns("center_StornoAdd")
+            Me.columncenter_StornoDateFrom = MyBase.Columns("center_StornoDateFrom")
+            Me.columncenter_CurrencyEnabled = MyBase.Columns("center_CurrencyEnabled")
+            Me.columncenter_ReceiptRequired = MyBase.Columns("center_ReceiptRequired")
+            Me.columncenter_DetailedInvoice = MyBase.Columns("center_DetailedInvoice")
+            Me.columncenter_ShowPaymentInvoice = MyBase.Columns("center_ShowPaymentInvoice")
+            Me.columncenter_ShowMite = MyBase.Columns("center_ShowMite")
+            ' The key's lower-case "defaultcurrency" is part of the column name as it stands. The
+            ' indexer falls back to a case-insensitive match, so a change in letter case alone may
+            ' still find the column. Do not rely on that fallback; keep the key's case identical
+            ' to the ColumnName.
+            Me.columncenter_defaultcurrency_UniId = MyBase.Columns("center_defaultcurrency_UniId")
+            Me.columncenter_bookkeeper_UniId = MyBase.Columns("center_bookkeeper_UniId")
+            Me.columncenter_CRSFilePath = MyBase.Columns("center_CRSFilePath")
+            Me.columncenter_NUraIP = MyBase.Columns("center_NUraIP")
+            Me.columncenter_NALogin = MyBase.Columns("center_NALogin")
+            Me.columncenter_NAPassword = MyBase.Columns("center_NAPassword")
+            Me.columncenter_FinancialClose = MyBase.Columns("center_FinancialClose")
+            Me.columncenter_CompanyLogo = MyBase.Columns("center_CompanyLogo")
+            Me.columncenter_Lock = MyBase.Columns("center_Lock")
+            Me.columncenter_VersionMajor = MyBase.Columns("center_VersionMajor")
+            Me.columncenter_VersionMinor = MyBase.Columns("center_VersionMinor")
+            Me.columncenter_VersionBuild = MyBase.Columns("center_VersionBuild")
+            Me.columncenter_PdfFilesPath = MyBase.Columns("center_PdfFilesPath")
+            Me.columncenter_BookKeepingMarkDelivered = MyBase.Columns("center_BookKeepingMarkDelivered")
+            Me.columncenter_UsePartnerBookingCode = MyBase.Columns("center_UsePartnerBookingCode")
+            Me.columncenter_InvoiceAdvance = MyBase.Columns("center_InvoiceAdvance")
+            Me.columncenter_InvoicePaymentrequest = MyBase.Columns("center_InvoicePaymentrequest")
+            Me.columncenter_InvoiceOppress = MyBase.Columns("center_InvoiceOppress")
+            Me.columncenter_InvoiceNumberYearly = MyBase.Columns("center_InvoiceNumberYearly")
+            Me.columncenter_CashReceiptNumberYearly = MyBase.Columns("center_CashReceiptNumberYearly")
+            Me.columncenter_FinancialCloseDate = MyBase.Columns("center_FinancialCloseDate")
+            Me.columncenter_InvoiceMargin = MyBase.Columns("center_InvoiceMargin")
+            Me.columncenter_ClientCodeIsNumber = MyBase.Columns("center_ClientCodeIsNumber")
+            ' "FulFilment" is spelled this way in the column name itself. Correcting the key alone
+            ' makes the lookup return Nothing.
+            Me.columncenter_InvoiceCheckFulFilment = MyBase.Columns("center_InvoiceCheckFulFilment")
+            Me.columncenter_GenerateInvoice = MyBase.Columns("center_GenerateInvoice")
+            Me.columncenter_GenerateDays = MyBase.Columns("center_GenerateDays")
+            Me.columncenter_Ticket = MyBase.Columns("center_Ticket")
+            Me.columncenter_Voucher = MyBase.Columns("center_Voucher")
+            Me.columncenter_InvoiceWithoutInsurance = MyBase.Columns("center_InvoiceWithoutInsurance")
+            Me.columncenter_DetailedAdvanceInvoice = MyBase.Columns("center_DetailedAdvanceInvoice")
+            Me.columncenter_InvoiceRequired = MyBase.Columns("center_InvoiceRequired")
+            Me.columncenter_UniqueOrder = MyBase.Columns("center_UniqueOrder")
+            Me.columncenter_UniqueOrderForm = MyBase.Columns("center_UniqueOrderForm")
+            Me.columncenter_UniqueVoucher = MyBase.Columns("center_UniqueVoucher")
+            Me.columncenter_UniqueConfirmation = MyBase.Columns("center_UniqueConfirmation")
+            Me.columncenter_UniqueRequest = MyBase.Columns("center_UniqueRequest")
+            Me.columncenter_DefaultSupplierCurrency_UniId = MyBase.Columns("center_DefaultSupplierCurrency_UniId")
+            Me.columncenter_ReservationDeadline = MyBase.Columns("center_ReservationDeadline")
+            Me.columncenter_ReservationConditional = MyBase.Columns("center_ReservationConditional")
+            Me.columncenter_ReservationMaxLength = MyBase.Columns("center_ReservationMaxLength")
+            Me.columncenter_CashReceiptandInvoice = MyBase.Columns("center_CashReceiptandInvoice")
+            Me.columncenter_InvoiceandCashReceipt = MyBase.Columns("center_InvoiceandCashReceipt")
+            Me.columncenter_ManualCashRegister = MyBase.Columns("center_ManualCashRegister")
+            Me.columncenter_CheckonInvoice = MyBase.Columns("center_CheckonInvoice")
+            Me.columncenter_PackageWithGeneralProfit = MyBase.Columns("center_PackageWithGeneralProfit")
+            Me.columncenter_NonPackageWithGeneralProfit = MyBase.Columns("center_NonPackageWithGeneralProfit")
+            Me.columncenter_PackageDiscount = MyBase.Columns("center_PackageDiscount")
+            Me.columncenter_PaySupplierAfterConfirmed = MyBase.Columns("center_PaySupplierAfterConfirmed")
+            Me.columncenter_CurrencyRateImport = MyBase.Columns("center_CurrencyRateImport")
+            Me.columncenter_ReservationStornoInvoiceAdvance = MyBase.Columns("center_ReservationStornoInvoiceAdvance")
+            Me.columncenter_ReservationStornoInvoice = MyBase.Columns("center_ReservationStornoInvoice")
+            Me.columncenter_GenerateAdvanceInvoice = MyBase.Columns("center_GenerateAdvanceInvoice")
+            Me.columncenter_ModulesCode = MyBase.Columns("center_ModulesCode")
+            Me.columncenter_EventLogMonth = MyBase.Columns("center_EventLogMonth")
+            Me.columncenter_tokeninvtype_UniId = MyBase.Columns("center_tokeninvtype_UniId")
+            Me.columncenter_StornoAddReq = MyBase.Columns("center_StornoAddReq")
+            Me.columncenter_DutyNumber = MyBase.Columns("center_DutyNumber")
+            Me.columncenter_Collateral = MyBase.Columns("center_Collateral")
+            Me.columncenter_ProxyHost = MyBase.Columns("center_ProxyHost")
+            Me.columncenter_ProxyPort = MyBase.Columns("center_ProxyPort")
+            Me.columncenter_ProxyLogin = MyBase.Columns("center_ProxyLogin")
+            Me.columncenter_ProxyPassword = MyBase.Columns("center_ProxyPassword")
+            Me.columncenter_FlightTicketImport = MyBase.Columns("center_FlightTicketImport")
+            Me.columncenter_UpdateDir = MyBase.Columns("center_UpdateDir")
+            Me.columncenter_TokenCode = MyBase.Columns("center_TokenCode")
+            Me.columncenter_IndividualCatalogCode = MyBase.Columns("center_IndividualCatalogCode")
+            Me.columncenter_ReservationRetro = MyBase.Columns("center_ReservationRetro")
+            Me.columncenter_InvoiceClientTransfer = MyBase.Columns("center_InvoiceClientTransfer")
+            Me.columncenter_StornoInvoiceOnResMod = MyBase.Columns("center_StornoInvoiceOnResMod")
+            Me.columncenter_PaymentDeadlineText = MyBase.Columns("center_PaymentDeadlineText")
+            Me.columncenter_MediaOnReports = MyBase.Columns("center_MediaOnReports")
+            Me.columncenter_InsuranceInvoiceCopy = MyBase.Columns("center_InsuranceInvoiceCopy")
+            Me.columncenter_FlightTicketInvoicing = MyBase.Columns("center_FlightTicketInvoicing")
+            Me.columncenter_StornoDays = MyBase.Columns("center_StornoDays")
+            Me.columncenter_PaqReqUseContractPrice = MyBase.Columns("center_PaqReqUseContractPrice")
+            Me.columncenter_StornoMustPrint = MyBase.Columns("center_StornoMustPrint")
+            ' The four margin keys differ only in their last word and all bind fields of the same
+            ' kind. Swapping two keys still compiles and still finds a column, so the mistake
+            ' would not surface here. It would only show up as values landing on the wrong side of
+            ' the page.
+            Me.columncenter_TopMargin = MyBase.Columns("center_TopMargin")
+            Me.columncenter_BottomMargin = MyBase.Columns("center_BottomMargin")
+            Me.columncenter_LeftMargin = MyBase.Columns("center_LeftMargin")
+            Me.columncenter_RightMargin = MyBase.Columns("center_RightMargin")
+            Me.columncenter_VoucherDouble = MyBase.Columns("center_VoucherDouble")
+            Me.columncenter_TransDayDiff = MyBase.Columns("center_TransDayDiff")
+            Me.columncenter_FTinvoiceNumber = MyBase.Columns("center_FTinvoiceNumber")
+            ' "Passanger" is the spelling of the stored column name. Keep the key as written even
+            ' if the field is renamed.
+            Me.columncenter_FTinvoicePassanger = MyBase.Columns("center_FTinvoicePassanger")
+            Me.columncenter_FTinvoiceRealizeService = MyBase.Columns("center_FTinvoiceRealizeService")
+            Me.columncenter_FTinvoicePretence = MyBase.Columns("center_FTinvoicePretence")
+            Me.columncenter_FTinvoiceAsk = MyBase.Columns("center_FTinvoiceAsk")
+            Me.columncenter_FTRegFeeToPrice = MyBase.Columns("center_FTRegFeeToPrice")
+            Me.columncenter_FTRegFeeToTAX = MyBase.Columns("center_FTRegFeeToTAX")
+            Me.columncenter_FTRegFeeSeparate = MyBase.Columns("center_FTRegFeeSeparate")
+            ' These TechId keys share one pattern and differ by a single word. A key copied onto
+            ' the wrong line binds an existing column to the wrong field, and no lookup fails.
+            ' Check each field against its own key when editing this block.
+            Me.columncenter_ftpricerealserv_TechId = MyBase.Columns("center_ftpricerealserv_TechId")
+            Me.columncenter_fttaxrealserv_TechId = MyBase.Columns("center_fttaxrealserv_TechId")
+            Me.columncenter_ftregfeerealserv_TechId = MyBase.Columns("center_ftregfeerealserv_TechId")
+            Me.columncenter_fthandlingfeerealserv_TechId = MyBase.Columns("center_fthandlingfeerealserv_TechId")
+            Me.columncenter_InvoiceInHeader = MyBase.Columns("center_InvoiceInHeader")
+            Me.columncenter_ServiceCommentOnContract = MyBase.Columns("center_ServiceCommentOnContract")
+            Me.columncenter_CheckSupplierNumber = MyBase.Columns("center_CheckSupplierNumber")
+            Me.columncenter_Accompic_Url = MyBase.Columns("center_Accompic_Url")
+            Me.columncenter_PaypromptTextOnReservation = MyBase.Columns("center_PaypromptTextOnReservation")
+            Me.columncenter_inv_PriceIsZero = MyBase.Columns("center_inv_PriceIsZero")
+            Me.columncenter_GenerateInvoiceWithBrokerage = MyBase.Columns("center_GenerateInvoiceWithBrokerage")
+            Me.columncenter_tokenstat_UniId_OnInvoice = MyBase.Columns("center_tokenstat_UniId_OnInvoice")
+            Me.columncenter_tokenstat_UniId_OnReceipt = MyBase.Columns("center_tokenstat_UniId_OnReceipt")
+            Me.columncenter_FTInvoiceRoute = MyBase.Columns("center_FTInvoiceRoute")
+            Me.columncenter_FTInvoiceComment = MyBase.Columns("center_FTInvoiceComment")
+            Me.columncenter_ftdiscountrealserv_TechId = MyBase.Columns("center_ftdiscountrealserv_TechId")
+            Me.columncenter_FTDiscountToPrice = MyBase.Columns("center_FTDiscountToPrice")
+            Me.columncenter_FTDiscountSeparate = MyBase.Columns("center_FTDiscountSeparate")
+            Me.columncenter_UseCorrectionInvoice = MyBase.Columns("center_UseCorrectionInvoice")
+            Me.columncenter_Default_realserv_TechId = MyBase.Columns("center_Default_realserv_TechId")
+            Me.columncenter_DefaultFT_office_TechId = MyBase.Columns("center_DefaultFT_office_TechId")
+            Me.columncenter_ReservationMustInsured = MyBase.Columns("center_ReservationMustInsured")
+            Me.columncenter_fprealserv_TechId = MyBase.Columns("center_fprealserv_TechId")
+            Me.columncenter_DefaultBSPPretence_UniId = MyBase.Columns("center_DefaultBSPPretence_UniId")
+            Me.columncenter_SMTPHost = MyBase.Columns("center_SMTPHost")
+            Me.columncenter_SMTPPort = MyBase.Columns("center_SMTPPort")
+            Me.columncenter_SMTPUser = MyBase.Columns("center_SMTPUser")
+            Me.columncenter_SMTPPassword = MyBase.Columns("center_SMTPPassword")
+            Me.columncenter_AtlasDaily = MyBase.Columns("center_AtlasDaily")
+            Me.columncenter_AtlasMonthly = MyBase.Columns("center_AtlasMonthly")
+            Me.columncenter_AtlasEmail = MyBase.Columns("center_AtlasEmail")
+            Me.columncenter_AtlasSubject = MyBase.Columns("center_AtlasSubject")
+            Me.columncenter_InsuranceSending = MyBase.Columns("center_InsuranceSending")
+            Me.columncenter_AtlasFrom = MyBase.Columns("center_AtlasFrom")
+            Me.columncenter_user_TechId_Colombus = MyBase.Columns("center_user_TechId_Colombus")
+            Me.columncenter_office_TechId_Colombus = MyBase.Columns("center_office_TechId_Colombus")
+            Me.columncenter_ColombusFolder = MyBase.Columns("center_ColombusFolder")
+            Me.columncenter_Colombus = MyBase.Columns("center_Colombus")
+            Me.columncenter_InsuranceInvoicePassengerName = MyBase.Columns("center_InsuranceInvoicePassengerName")
+            Me.columncenter_FPinvoiceRealizeService = MyBase.Columns("center_FPinvoiceRealizeService")
+            Me.columncenter_FPinvoiceNumber = MyBase.Columns("center_FPinvoiceNumber")
+            ' Same spelling as the "FT" column above. Changing the key alone breaks the lookup.
+            Me.columncenter_FPinvoicePassanger = MyBase.Columns("center_FPinvoicePassanger")
+            Me.columncenter_FPinvoiceAirline = MyBase.Columns("center_FPinvoiceAirline")
+            Me.columncenter_FPinvoiceRoute = MyBase.Columns("center_FPinvoiceRoute")
+            Me.columncenter_FPinvoiceAsk = MyBase.Columns("center_FPinvoiceAsk")
+            Me.columncenter_DefaultBSPWithPositionNumberPretence_UniId = MyBase.Columns("center_DefaultBSPWithPositionNumberPretence_UniId")
+            Me.columncenter_InvoiceMustPrint = MyBase.Columns("center_InvoiceMustPrint")
+            Me.columncenter_FTInvoiceAirline = MyBase.Columns("center_FTInvoiceAirline")
+            ' The eight keys below come in Interior/Exterior pairs for four document kinds. An
+            ' exchanged pair still resolves to real columns, so nothing fails at lookup time. Keep
+            ' each field paired with the key of the same name.
+            Me.columncenter_CustomerInteriorBegin = MyBase.Columns("center_CustomerInteriorBegin")
+            Me.columncenter_CustomerExteriorBegin = MyBase.Columns("center_CustomerExteriorBegin")
+            Me.columncenter_AdvanceInteriorBegin = MyBase.Columns("center_AdvanceInteriorBegin")
+            Me.columncenter_AdvanceExteriorBegin = MyBase.Columns("center_AdvanceExteriorBegin")
+            Me.columncenter_PaymentrequestInteriorBegin = MyBase.Columns("center_PaymentrequestInteriorBegin")
+            Me.columncenter_PaymentrequestExteriorBegin = MyBase.Columns("center_PaymentrequestExteriorBegin")
+            Me.columncenter_OppressInteriorBegin = MyBase.Columns("center_OppressInteriorBegin")
+            Me.columncenter_OppressExteriorBegin = MyBase.Columns("center_OppressExteriorBegin")
+            Me.columncenter_IsResdetDateOnVoucher = MyBase.Columns("center_IsResdetDateOnVoucher")
+            Me.columncenter_XAirplusTextOnInvoice = MyBase.Columns("center_XAirplusTextOnInvoice")
+            Me.columncenter_RouteToComment = MyBase.Columns("center_RouteToComment")
+            Me.columncenter_EuromondialFrom = MyBase.Columns("center_EuromondialFrom")
+            Me.columncenter_EuromondialEmail = MyBase.Columns("center_EuromondialEmail")
+            Me.columncenter_EuromondialSubject = MyBase.Columns("center_EuromondialSubject")
+            Me.columncenter_VATDetailVisible = MyBase.Columns("center_VATDetailVisible")
+            Me.columncenter_ExitInvoiceIfHaveCashreceipt = MyBase.Columns("center_ExitInvoiceIfHaveCashreceipt")
+            Me.columncenter_DefaultRegistrationFee = MyBase.Columns("center_DefaultRegistrationFee")
+            Me.columncenter_DefaultHandlingFee = MyBase.Columns("center_DefaultHandlingFee")
+            Me.columncenter_SetTripDateFromFlightTicket = MyBase.Columns("center_SetTripDateFromFlightTicket")
+            Me.columncenter_DefaultStornoInsInvPaymode_UniId = MyBase.Columns("center_DefaultStornoInsInvPaymode_UniId")
+            Me.columncenter_UniqueVoucherPrintCount = MyBase.Columns("center_UniqueVoucherPrintCount")
+            ' "Cerificate" is the stored column name, unlike "Certificate" in the key further
+            ' down. The two are different columns, and unifying the spelling would make one of the
+            ' lookups return Nothing.
+            Me.columncenter_EInvoiceCerificate = MyBase.Columns("center_EInvoiceCerificate")
+            Me.columncenter_EInvoiceServerTimeout = MyBase.Columns("center_EInvoiceServerTimeout")
+            Me.columncenter_EInvoiceEMailAccess = MyBase.Columns("center_EInvoiceEMailAccess")
+            Me.columncenter_ResClientOnOrder = MyBase.Columns("center_ResClientOnOrder")
+            Me.columncenter_ImportUser_TechId = MyBase.Columns("center_ImportUser_TechId")
+            Me.columncenter_IsPassengerAddressOnOrder = MyBase.Columns("center_IsPassengerAddressOnOrder")
+            Me.columncenter_DeadlineDateDifference = MyBase.Columns("center_DeadlineDateDifference")
+            Me.columncenter_ConnectionTimeout = MyBase.Columns("center_ConnectionTimeout")
+            ' The B2B and B2C keys mirror each other across these four lines. As with the other
+            ' pairs, a swap is silent and binds the limit or user of one kind to the other.
+            Me.columncenter_MaxAmountB2B = MyBase.Columns("center_MaxAmountB2B")
+            Me.columncenter_MaxAmountB2C = MyBase.Columns("center_MaxAmountB2C")
+            Me.columncenter_user_TechId_B2B = MyBase.Columns("center_user_TechId_B2B")
+            Me.columncenter_user_TechId_B2C = MyBase.Columns("center_user_TechId_B2C")
+            Me.columncenter_EInvoiceTestMode = MyBase.Columns("center_EInvoiceTestMode")
+            Me.columncenter_ChangeAccentOnSuiteTicket = MyBase.Columns("center_ChangeAccentOnSuiteTicket")
+            ' This key is spelled "Certificate", the correct spelling. It must not be aligned with
+            ' the "Cerificate" key above, because each names its own column.
+            Me.columncenter_EInvoiceCertificateKeyID = MyBase.Columns("center_EInvoiceCertificateKeyID")
+            Me.columncenter_EInvoiceEmailSubject = MyBase.Columns("center_EInvoiceEmailSubject")
+            Me.columncenter_EInvoiceTemplateId = MyBase.Columns("center_EInvoiceTemplateId")
+            Me.columncenter_CommandTimeoutBackup = MyBase.Columns("center_CommandTimeoutBackup")
+            Me.columncenter_ProgramCommentOnContract = MyBase.Columns("center_ProgramCommentOnContract")
+            Me.columncenter_PassengerOnInvoiceComment = MyBase.Columns("center_PassengerOnInvoiceComment")
+            Me.columncenter_ShowAdvanceInvoicesOnCustomerInvoice = MyBase.Columns("center_ShowAdvanceInvoicesOnCustomerInvoice")
+            Me.columncenter_VoucherDoubleUnique = MyBase.Columns("center_VoucherDoubleUnique")
+            ' "Changable" is spelled this way in the column name. A corrected key finds no column.
+            Me.columncenter_Realserv_NameChangable = MyBase.Columns("center_Realserv_NameChangable")
+            ' The key carries the full suffix. A field with a shorter name would still need this
+            ' exact key, since the lookup is by column name only.
+            Me.columncenter_defaultcurrency_UniId_ApplyOnSeveralReservation = MyBase.Columns("center_defaultcurrency_UniId_ApplyOnSeveralReservation")
+            Me.columncenter_IsSupplierPretenceMustSet = MyBase.Columns("center_IsSupplierPretenceMustSet")
+            Me.columncenter_DisplayPaymentTimingOnContract = MyBase.Columns("center_DisplayPaymentTimingOnContract")
+            Me.columncenter_DisplayPaymentTimingOnConfirmation = MyBase.Columns("center_DisplayPaymentTimingOnConfirmation")
+            Me.columncenter_ShowTranslineCommentOnContract = MyBase.Columns("center_ShowTranslineCommentOnContract")
+            Me.columncenter_ClientCodeIsManual = MyBase.Columns("center_ClientCodeIsManual")
+            ' The English e-invoice keys repeat the names of the earlier subject and template keys
+            ' with "English" appended. Dropping the suffix would bind these fields to those
+            ' earlier columns instead. No lookup would fail, and both fields would share one
+            ' column.
+            Me.columncenter_EInvoiceEmailSubjectEnglish = MyBase.Columns("center_EInvoiceEmailSubjectEnglish")
+            Me.columncenter_EInvoiceTemplateIdEnglish = MyBase.Columns("center_EInvoiceTemplateIdEnglish")
+            Me.columncenter_EInvoiceLanguageCodeEnglish = MyBase.Columns("center_EInvoiceLanguageCodeEnglish")
+            Me.columncenter_fpservicefeerealserv_TechId = MyBase.Columns("center_fpservicefeerealserv_TechId")
+            Me.columncenter_fptaxrealserv_TechId = MyBase.Columns("center_fptaxrealserv_TechId")
+            Me.columncenter_FPTaxSeparate = MyBase.Columns("center_FPTaxSeparate")
+            Me.columncenter_FPServiceFeeSeparate = MyBase.Columns("center_FPServiceFeeSeparate")
+            Me.columncenter_ChangeTicketPriceAndTaxModify = MyBase.Columns("center_ChangeTicketPriceAndTaxModify")
+        End Sub
+        
+    End Class
+    
+End Class

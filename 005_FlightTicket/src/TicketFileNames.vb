@@ -1,0 +1,50 @@
+Imports System.Collections.Specialized
+Imports System.IO.Directory
+
+Public Class TicketFileNames
+    Public Const FILENAME_FILTER As String = "*"
+    Public Const AIR_EXT As String = ".air"
+    Public Const MIR_EXT As String = ".mir"
+    Public Const TXT_EXT As String = ".txt"
+    Public Const MIRFILENAME As String = "mirfile.txt"
+
+    ''' <summary>
+    ''' Only Amadeus and Galileo are handled. Any other type returns Nothing.
+    ''' </summary>
+    Public Shared Function GetTicketNames(ByVal crspath As String, ByVal tickettype As TicketEnums.SupportedTickets) As String()
+        Dim filenames() As String
+        Dim air_filenames() As String
+        Dim txt_filenames() As String
+        Dim filestringcoll As StringCollection
+        Dim i As Integer
+
+        Select Case tickettype
+            Case TicketEnums.SupportedTickets.Amadeus
+                air_filenames = GetFiles(crspath, FILENAME_FILTER & AIR_EXT)
+                txt_filenames = GetFiles(crspath, FILENAME_FILTER & TXT_EXT)
+                filestringcoll = New StringCollection
+                filestringcoll.AddRange(air_filenames)
+                filestringcoll.AddRange(txt_filenames)
+
+                'Eltor a mirfile.txt
+                For i = filestringcoll.Count - 1 To 0 Step -1
+                    ' This match only happens when crspath ends with a directory separator,
+                    ' because GetFiles returns full paths.
+                    If filestringcoll(i).ToLower = (crspath & MIRFILENAME).ToLower Then
+                        filestringcoll.RemoveAt(i)
+                    End If
+                Next
+
+                ' With an empty collection this becomes ReDim(-1), which gives an empty array, not
+                ' Nothing.
+                ReDim filenames(filestringcoll.Count - 1)
+                filestringcoll.CopyTo(filenames, 0)
+
+            Case TicketEnums.SupportedTickets.Galileo
+                filenames = GetFiles(crspath, FILENAME_FILTER & MIR_EXT)
+        End Select
+
+        Return filenames
+    End Function
+
+End Class
