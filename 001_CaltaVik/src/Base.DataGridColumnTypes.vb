@@ -165,7 +165,7 @@ Public Class DataGridTimePickerColumn
 	''' <summary>
 	''' Any value change marks an edit, so the next Commit writes the value back.
 	''' </summary>
-	Private Sub TimePickerValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub TimePickerValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
 		isEditing = True
 		ColumnStartedEditing(timePicker)
 	End Sub
@@ -394,7 +394,7 @@ Public Class DataGridComboBoxColumn
         End If
     End Sub
 
-    Private Sub ComboBoxValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ComboBoxValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Me.isEditing = True
         Try
             ' Errors raised while the grid starts the edit are ignored. The edit flag is already
@@ -411,7 +411,7 @@ Public Class DataGridComboBoxColumn
         MyBase.ColumnStartedEditing(myCombo)
     End Sub
 
-    Private Sub ComboBoxDropDown(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ComboBoxDropDown(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Opening the list makes Commit write SelectedValue again.
         Me._isWritten = False
     End Sub

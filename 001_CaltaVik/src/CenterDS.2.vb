@@ -12,7 +12,7 @@ Partial Public Class CenterDS
         ''' center_PackageDiscount and the three version parts, hold only 0 to 255.
         ''' center_StornoDays holds only -32768 to 32767.
         ''' </summary>
-        Public Function AddistCenterRow(ByVal center_TechId As Integer, _
+        Public Overloads Function AddistCenterRow(ByVal center_TechId As Integer, _
                 ByVal center_SysActive As Boolean, _
                 ByVal center_MiteNia_UniId As Integer, _
                 ByVal center_trag_UniId As Integer, _

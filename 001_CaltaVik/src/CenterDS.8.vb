@@ -278,7 +278,7 @@ Partial Public Class CenterDS
     '''</summary>
     <System.Diagnostics.DebuggerStepThrough()> _
     Public Class istPretenceRowChangeEvent
-        Inherits EventArgs
+        Inherits System.EventArgs
 
         Private eventRow As istPretenceRow
 
@@ -557,7 +557,7 @@ Partial Public Class CenterDS
     '''</summary>
     <System.Diagnostics.DebuggerStepThrough()> _
     Public Class istTokenStatusRowChangeEvent
-        Inherits EventArgs
+        Inherits System.EventArgs
 
         Private eventRow As istTokenStatusRow
 
@@ -814,7 +814,7 @@ Partial Public Class CenterDS
     '''</summary>
     <System.Diagnostics.DebuggerStepThrough()> _
     Public Class istOfficeRowChangeEvent
-        Inherits EventArgs
+        Inherits System.EventArgs
 
         Private eventRow As istOfficeRow
 

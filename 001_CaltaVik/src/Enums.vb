@@ -5,6 +5,13 @@ Public Enum EPosition
   _Last = 3
 End Enum
 
+''' <summary>
+''' res_resstat_UniId values (istReservationStatus rows of db/).
+''' </summary>
+Public Enum TravelStatus
+  Cancelled = 2
+End Enum
+
 Namespace Enums
   ''' <summary>
   ''' Values follow declaration order from 0, so inserting a member renumbers every member after

@@ -569,7 +569,7 @@ Public Class Globals
 
     Public Shared Function CalculateAge(ByVal Today As Date, ByVal DateOfBirth As Date) As Integer
         Dim Age As Integer = DateDiff(DateInterval.Year, DateOfBirth, Today)
-        Age = Age - IIf(Today < DateSerial(Year(Today), Month(DateOfBirth), Day(DateOfBirth)), 1, 0)
+        Age = Age - IIf(Today < DateSerial(Year(Today), Month(DateOfBirth), Microsoft.VisualBasic.Day(DateOfBirth)), 1, 0)
         Return Age
     End Function
 

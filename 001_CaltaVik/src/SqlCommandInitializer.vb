@@ -435,49 +435,49 @@ Public Class SqlCommandInitializer
 
 #Region " IDbCommandInitializer Members "
   Private _selectCommand As IDbCommand
-  Public ReadOnly Property SelectCommand() As IDbCommand
+  Public ReadOnly Property SelectCommand() As IDbCommand Implements IDbCommandInitializer.SelectCommand
     Get
       Return _selectCommand
     End Get
   End Property
 
   Private _selectPageCommand As IDbCommand
-  Public ReadOnly Property SelectPageCommand() As IDbCommand
+  Public ReadOnly Property SelectPageCommand() As IDbCommand Implements IDbCommandInitializer.SelectPageCommand
     Get
       Return _selectPageCommand
     End Get
   End Property
 
   Private _selectRowsCountCommand As IDbCommand
-  Public ReadOnly Property SelectRowsCountCommand() As IDbCommand
+  Public ReadOnly Property SelectRowsCountCommand() As IDbCommand Implements IDbCommandInitializer.SelectRowsCountCommand
     Get
       Return _selectRowsCountCommand
     End Get
   End Property
 
   Private _insertCommand As IDbCommand
-  Public ReadOnly Property InsertCommand() As IDbCommand
+  Public ReadOnly Property InsertCommand() As IDbCommand Implements IDbCommandInitializer.InsertCommand
     Get
       Return _insertCommand
     End Get
   End Property
 
   Private _updateCommand As IDbCommand
-  Public ReadOnly Property UpdateCommand() As IDbCommand
+  Public ReadOnly Property UpdateCommand() As IDbCommand Implements IDbCommandInitializer.UpdateCommand
     Get
       Return _updateCommand
     End Get
   End Property
 
   Private _deleteCommand As IDbCommand
-  Public ReadOnly Property DeleteCommand() As IDbCommand
+  Public ReadOnly Property DeleteCommand() As IDbCommand Implements IDbCommandInitializer.DeleteCommand
     Get
       Return _deleteCommand
     End Get
   End Property
 
   Private _table As DataTable
-  Public Property Table() As System.Data.DataTable
+  Public Property Table() As System.Data.DataTable Implements IDbCommandInitializer.Table
     Get
       Return _table
     End Get
@@ -486,7 +486,7 @@ Public Class SqlCommandInitializer
     End Set
   End Property
 
-  Public ReadOnly Property IdColumn() As DataColumn
+  Public ReadOnly Property IdColumn() As DataColumn Implements IDbCommandInitializer.IdColumn
     Get
       Dim dc As DataColumn
       For Each dc In Table.Columns
@@ -499,7 +499,7 @@ Public Class SqlCommandInitializer
   End Property
 
   Private _filterExpr As String
-  Public Property FilterExpr() As String
+  Public Property FilterExpr() As String Implements IDbCommandInitializer.FilterExpr
     Get
       Return _filterExpr
     End Get
@@ -509,7 +509,7 @@ Public Class SqlCommandInitializer
   End Property
 
   Private _sortExpr As String
-  Public Property SortExpr() As String
+  Public Property SortExpr() As String Implements IDbCommandInitializer.SortExpr
     Get
       Return _sortExpr
     End Get
@@ -519,7 +519,7 @@ Public Class SqlCommandInitializer
   End Property
 
   Private _rowsInPage As Integer
-  Public Property RowsInPage() As Integer
+  Public Property RowsInPage() As Integer Implements IDbCommandInitializer.RowsInPage
     Get
       Return _rowsInPage
     End Get
@@ -529,7 +529,7 @@ Public Class SqlCommandInitializer
   End Property
 
   Private _pageCount As Integer
-  Public Property PageCount() As Integer
+  Public Property PageCount() As Integer Implements IDbCommandInitializer.PageCount
     Get
       Return _pageCount
     End Get

@@ -269,7 +269,7 @@ Namespace Controls
         '
         '  PROCEDURE THAT MAKES TEXT FORMATING WHEN LEAVE
         '
-        Private Sub TextBox_Leave(ByVal eventControl As Object, ByVal theEvents As EventArgs) Handles MyBase.Leave
+        Private Sub TextBox_Leave(ByVal eventControl As Object, ByVal theEvents As System.EventArgs) Handles MyBase.Leave
             ' Leaving re-runs the typed text through Value, which refreshes _Value and the
             ' formatting. ReadOnly boxes are left as they are.
             Try
@@ -284,7 +284,7 @@ Namespace Controls
         '
         '  PROCEDURE THAT MAKES TEXT FORMATING WHEN ENTER
         '
-        Private Sub TextBox_Enter(ByVal eventControl As Object, ByVal theEvents As EventArgs) Handles MyBase.Enter
+        Private Sub TextBox_Enter(ByVal eventControl As Object, ByVal theEvents As System.EventArgs) Handles MyBase.Enter
             Try
                 'CHANGE FORMAT FROM DEFAULT VALUE
                 If Not Me.ReadOnly Then

@@ -4,7 +4,7 @@ Namespace DataGridCheckBoxChangeEvent
     ''' </summary>
     Public Class BoolValueChangedEventArgs
 
-        Inherits EventArgs
+        Inherits System.EventArgs
 
         Private _column As Integer
         Private _row As Integer
