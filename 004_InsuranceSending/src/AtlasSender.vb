@@ -51,7 +51,7 @@ Public Class AtlasSender
     'real lastRun, sqlNow used in sql
     'lastRun.Date and sqlNow.Date used in filter
     Public Sub New(ByVal centerRow As System.Data.DataRow, ByVal sqlConn As System.Data.SqlClient.SqlConnection)
-        Init(centerRow, sqlConn)
+        Initialize(centerRow, sqlConn)
 
         Me.smtpFrom = CType(centerRow("center_AtlasFrom"), String)
         Me.smtpEmail = CType(centerRow("center_AtlasEmail"), String)
@@ -80,7 +80,7 @@ Public Class AtlasSender
             sql.CommandText = SQL_GET_LASTRUN
             Dim lastRunO As Object = sql.ExecuteScalar()
             ' With no job row, a 1900-01-01 start makes the filter take every policy up to today.
-            If IsNothing(lastRunO) Then
+            If IsNothing(lastRunO) OrElse IsDBNull(lastRunO) Then
                 Me.lastRun = New Date(1900, 1, 1)
             Else
                 Me.lastRun = CType(lastRunO, Date)
@@ -139,7 +139,7 @@ Public Class AtlasSender
         Dim sw As StreamWriter = Nothing
         Try
             ' Name uses sqlNow to the second. FileMode.Create overwrites a file of the same name.
-            Me.fileName = dir & "\patl" & Me.sqlNow.Year.ToString & _
+            Me.fileName = IO.Path.Combine(dir, "patl") & Me.sqlNow.Year.ToString & _
                 Me.sqlNow.Month.ToString.PadLeft(2, "0"c) & _
                 Me.sqlNow.Day.ToString.PadLeft(2, "0"c) & _
                 "_" & _

@@ -177,7 +177,7 @@ Public Class EuromondialSender
             Dim o As Object = sqlCmd.ExecuteScalar
             ' With no job row, the start date is 1900-01-01, so the first run takes every active
             ' policy up to today.
-            If IsNothing(o) Then
+            If IsNothing(o) OrElse IsDBNull(o) Then
                 lastRun = New DateTime(1900, 1, 1)
             Else
                 lastRun = CDate(o)
@@ -233,7 +233,7 @@ Public Class EuromondialSender
 
             ' The name is built from sqlNow. A run at 14:07:09 ends in "_140709.xls", with every
             ' part zero-padded to two digits.
-            fileName = dir & "\patl" & sqlNow.Year.ToString & sqlNow.Month.ToString.PadLeft(2, "0"c) & sqlNow.Day.ToString.PadLeft(2, "0"c) & _
+            fileName = IO.Path.Combine(dir, "peur") & sqlNow.Year.ToString & sqlNow.Month.ToString.PadLeft(2, "0"c) & sqlNow.Day.ToString.PadLeft(2, "0"c) & _
              "_" & sqlNow.Hour.ToString.PadLeft(2, "0"c) & sqlNow.Minute.ToString.PadLeft(2, "0"c) & _
              sqlNow.Second.ToString.PadLeft(2, "0"c) & ".xls"
 

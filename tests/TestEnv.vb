@@ -1,0 +1,40 @@
+''' <summary>
+''' Where the stand-ins that tests/run.sh starts listen, and the connection string of the test
+''' database; each value can be set by an environment variable of the same name.
+''' </summary>
+Public Module TestEnv
+    Public Function Setting(ByVal name As String, ByVal fallback As String) As String
+        Dim v As String = Environment.GetEnvironmentVariable(name)
+        If String.IsNullOrEmpty(v) Then Return fallback
+        Return v
+    End Function
+
+    Public ReadOnly Property ConnectionString() As String
+        Get
+            Return Setting("TEST_SQL", "Data Source=127.0.0.1,14330;Initial Catalog=Iserver;User ID=sa;Password=sa;Pooling=false")
+        End Get
+    End Property
+
+    Public ReadOnly Property WebServiceUrl() As String
+        Get
+            Return Setting("TEST_WS_URL", "http://127.0.0.1:18080/mitenia/MiteniaService.asmx")
+        End Get
+    End Property
+
+    Public ReadOnly Property WebServiceOut() As String
+        Get
+            Return Setting("TEST_WS_OUT", IO.Path.Combine(IO.Path.GetTempPath(), "ws-out"))
+        End Get
+    End Property
+
+    Public ReadOnly Property MailDir() As String
+        Get
+            Return Setting("TEST_MAIL_DIR", IO.Path.Combine(IO.Path.GetTempPath(), "smtp-mail"))
+        End Get
+    End Property
+
+    ''' <summary>Points the framework's data helpers at the test database.</summary>
+    Public Sub UseTestDatabase()
+        CaltaVik.Globals.ConnectionString = ConnectionString
+    End Sub
+End Module
