@@ -48,7 +48,7 @@ Partial Public Class IserverService
             Dim ownConnection As SqlConnection = Nothing
             Try
                 If IsNothing(cmd) Then
-                    ownConnection = New SqlConnection(Globals.ConnectionString)
+                    ownConnection = New SqlConnection(CaltaVik.Globals.ConnectionString)
                     ownConnection.Open()
                     logCmd.Connection = ownConnection
                 Else

@@ -21,7 +21,7 @@ Public Class AgentUpdater
 
     Public Sub CheckForUpdates()
         Try
-            Dim t As DataTable = Globals.ExecuteReader("SELECT update_AgentVersion, update_AgentURL FROM istUpdate WHERE update_SysActive = 1 AND update_AgentVersion <> ''", Nothing, Nothing, True, Nothing, -1)
+            Dim t As DataTable = CaltaVik.Globals.ExecuteReader("SELECT update_AgentVersion, update_AgentURL FROM istUpdate WHERE update_SysActive = 1 AND update_AgentVersion <> ''", Nothing, Nothing, True, Nothing, -1)
             For Each r As DataRow In t.Rows
                 Dim newVersion As String = CStr(r("update_AgentVersion"))
                 Dim file As String = IO.Path.Combine(ExecutingPath, IO.Path.GetFileName(CStr(r("update_AgentURL"))))

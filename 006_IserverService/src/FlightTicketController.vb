@@ -299,7 +299,7 @@ Public Class FlightTicketController
         'Ha vissza lett számlázva a korábbi csere költsége is, akkor azt is vissza kell fizessük.
         If crs = CaltaVik.Enums.SupportedCRS.Galileo Then
             Select Case ticket.mir_tipus
-                Case FlightTicket.TicketEnums.MIRType.ExchangeMIR
+                Case FlightTicket.TicketEnums.MIRType.Exchange
                     Dim ft_row_first As DataRow = Me.GetFirstFlightTicket(ticket.csere_jegyszam, my_sqlc)
                     Dim restore_cost As DataRow = Me.GetPreviousFlightTicket(ft_row.Item("ft_ExchangeNumber"), my_sqlc)
                     'Csak akkor, ha megelőzően volt csere (és ezért számoltunk fel működési költséget)!
@@ -465,16 +465,16 @@ Public Class FlightTicketController
 
         Dim SqlComm As String = "EXEC istFlightTicketSP_Insert "
         ' Normal, manual, exchange and missing MIRs become active 'N' records; refunds become
-        ' inactive 'R' and voids or spoiled tickets inactive 'V'. MIRType.Void becomes an
+        ' inactive 'R' and voids or spoiled tickets inactive 'V'. MIRType.Unknown becomes an
         ' inactive record with an empty type.
-        If repjegy.mir_tipus <> TicketEnums.MIRType.Void Then
+        If repjegy.mir_tipus <> TicketEnums.MIRType.Unknown Then
             Select Case repjegy.mir_tipus
-                Case TicketEnums.MIRType.NormalTicket, TicketEnums.MIRType.ManualMIR, _
-                        TicketEnums.MIRType.ExchangeMIR, TicketEnums.MIRType.Missing
+                Case TicketEnums.MIRType.RegularMir, TicketEnums.MIRType.NonAccountingMir, _
+                        TicketEnums.MIRType.Exchange, TicketEnums.MIRType.DualMir
                     SqlComm = SqlComm & "@ft_SysActive=1, @ft_Type='N', "
-                Case TicketEnums.MIRType.RefundMIR
+                Case TicketEnums.MIRType.Refund
                     SqlComm = SqlComm & "@ft_SysActive=0, @ft_Type='R', "
-                Case TicketEnums.MIRType.VoidMIR, TicketEnums.MIRType.SpoiledMIR
+                Case TicketEnums.MIRType.Void, TicketEnums.MIRType.Spoiled
                     SqlComm = SqlComm & "@ft_SysActive=0, @ft_Type='V', "
             End Select
         Else
@@ -535,11 +535,11 @@ Public Class FlightTicketController
         SqlComm = SqlComm & "@ft_paymode_UniId=0, "
         SqlComm = SqlComm & "@ft_NotInvoice=0, "
         Select Case repjegy.csere_tipusa
-            Case TicketEnums.ExchangeType.Agency
+            Case TicketEnums.ExchangeType.AddCollect
                 SqlComm = SqlComm & "@ft_ExchangeType='A', "
-            Case TicketEnums.ExchangeType.ExchangeException
+            Case TicketEnums.ExchangeType.EvenExchange
                 SqlComm = SqlComm & "@ft_ExchangeType='E', "
-            Case TicketEnums.ExchangeType.Real
+            Case TicketEnums.ExchangeType.Refund
                 SqlComm = SqlComm & "@ft_ExchangeType='R', "
             Case Else
                 SqlComm = SqlComm & "@ft_ExchangeType='', "
@@ -688,23 +688,15 @@ Public Class FlightTicketController
                     Select Case atpayment.payment_mode
                         Case TicketEnums.FormOfPayment.Cash
                             SqlComm = SqlComm & "1, "
-                        Case TicketEnums.FormOfPayment.AmericanExpress
-                            SqlComm = SqlComm & "2, "
-                        Case TicketEnums.FormOfPayment.Diners
-                            SqlComm = SqlComm & "3, "
-                        Case TicketEnums.FormOfPayment.EuroCard
-                            SqlComm = SqlComm & "4, "
-                        Case TicketEnums.FormOfPayment.JCB
-                            SqlComm = SqlComm & "5, "
-                        Case TicketEnums.FormOfPayment.MasterCard
-                            SqlComm = SqlComm & "6, "
-                        Case TicketEnums.FormOfPayment.Visa
-                            SqlComm = SqlComm & "7, "
-                        Case TicketEnums.FormOfPayment.Account
+                        Case TicketEnums.FormOfPayment.CreditCard, TicketEnums.FormOfPayment.CreditCardCRS, TicketEnums.FormOfPayment.CreditCardDisc
+                            ' A card pays by its code: AX 2, DC 3, CA (EuroCard) 4, JC 5, MC 6, VI 7.
+                            Dim card As Integer = Array.IndexOf(New String() {"AX", "DC", "CA", "JC", "MC", "VI"}, UCase(atpayment.hitelkartya_tipusa))
+                            SqlComm = SqlComm & IIf(card < 0, 1, card + 2).ToString & ", "
+                        Case TicketEnums.FormOfPayment.BankTransfer
                             SqlComm = SqlComm & "8, "
-                        Case TicketEnums.FormOfPayment.Electronic
+                        Case TicketEnums.FormOfPayment.MoneyOrder
                             SqlComm = SqlComm & "9, "
-                        Case TicketEnums.FormOfPayment.NoPayment
+                        Case TicketEnums.FormOfPayment.NoPaymentRequired
                             SqlComm = SqlComm & "10, "
                         Case Else
                             SqlComm = SqlComm & "1, "
@@ -791,7 +783,7 @@ Public Class FlightTicketController
                         If Not IsNothing(repjegyek(RepJegyIx).repjegy_szama) AndAlso repjegyek(RepJegyIx).repjegy_szama.Length > 0 Then
 
                             'Dual MIR detected, stop processing (no invoice correction is made):
-                            If repjegyek(RepJegyIx).mir_tipus = TicketEnums.MIRType.Missing Then
+                            If repjegyek(RepJegyIx).mir_tipus = TicketEnums.MIRType.DualMir Then
 
                                 'Megnézzük, hogy van-e egyezés:
                                 SqlComm = "SELECT ft_UniId FROM istFlightTicket WHERE ft_Number='" & SqlEscape(repjegyek(RepJegyIx).repjegy_szama.ToString) & "'"
@@ -814,9 +806,9 @@ Public Class FlightTicketController
                             SqlComm = "SELECT ft_UniId FROM istFlightTicket WHERE ft_Type='"
                             Select Case repjegyek(RepJegyIx).mir_tipus
 
-                                Case TicketEnums.MIRType.ExchangeMIR : SqlComm = SqlComm & "C" 'Cserét ne kezeljük többszörösen!!!!!!
-                                Case TicketEnums.MIRType.RefundMIR : SqlComm = SqlComm & "R"
-                                Case TicketEnums.MIRType.VoidMIR, TicketEnums.MIRType.SpoiledMIR : vtapp = True
+                                Case TicketEnums.MIRType.Exchange : SqlComm = SqlComm & "C" 'Cserét ne kezeljük többszörösen!!!!!!
+                                Case TicketEnums.MIRType.Refund : SqlComm = SqlComm & "R"
+                                Case TicketEnums.MIRType.Void, TicketEnums.MIRType.Spoiled : vtapp = True
 
                                 Case TicketEnums.MIRType.CancelledRefund : vtapp = True
 
@@ -834,7 +826,7 @@ Public Class FlightTicketController
                             If vtapp Or ft_Uniid = 0 Then
 
                                 Select Case repjegyek(RepJegyIx).mir_tipus
-                                    Case TicketEnums.MIRType.ExchangeMIR
+                                    Case TicketEnums.MIRType.Exchange
 
                                         ' csere_jegyszam is the number of the ticket being
                                         ' replaced. Only its active 'N' record can be
@@ -850,7 +842,7 @@ Public Class FlightTicketController
                                             ' An exchange exception with no original record gets
                                             ' zero price and tax, so the new record books no
                                             ' amount.
-                                            If repjegyek(RepJegyIx).csere_tipusa = TicketEnums.ExchangeType.ExchangeException Then
+                                            If repjegyek(RepJegyIx).csere_tipusa = TicketEnums.ExchangeType.EvenExchange Then
                                                 repjegyek(RepJegyIx).ar = 0
                                                 repjegyek(RepJegyIx).repteri_illetek = 0
                                             End If
@@ -897,7 +889,7 @@ Public Class FlightTicketController
                                             ' record was invoiced and the exchange is not an
                                             ' exception. Amadeus passes the HUF price computed
                                             ' above; Galileo passes the MIR price.
-                                            If repjegyek(RepJegyIx).csere_tipusa <> TicketEnums.ExchangeType.ExchangeException And _
+                                            If repjegyek(RepJegyIx).csere_tipusa <> TicketEnums.ExchangeType.EvenExchange And _
                                                 csereznivaloft.Item("ft_inv_UniId") > 0 Then
                                                 Select Case crs
                                                     Case Enums.SupportedCRS.Amadeus
@@ -911,7 +903,7 @@ Public Class FlightTicketController
 
                                         Me.NusqlLog(87, repjegyek(RepJegyIx), "SaveTicketsSQL()", repjegyek(RepJegyIx).filename, repjegyek(RepJegyIx).repjegy_szama, repjegyek(RepJegyIx).utas_neve, repjegyek(RepJegyIx).csere_tipusa.ToString & " " & repjegyek(RepJegyIx).csere_jegyszam)
 
-                                    Case TicketEnums.MIRType.RefundMIR
+                                    Case TicketEnums.MIRType.Refund
                                         ' When an active 'C' record with this number exists,
                                         ' the refund is ignored with event 95. Otherwise the
                                         ' active 'N' or 'M' record is refunded.
@@ -1065,14 +1057,14 @@ Public Class FlightTicketController
                                         End If
 
 
-                                    Case TicketEnums.MIRType.VoidMIR, TicketEnums.MIRType.SpoiledMIR
+                                    Case TicketEnums.MIRType.Void, TicketEnums.MIRType.Spoiled
                                         ' Only the active 'N' record can be voided or spoiled.
                                         Dim aktualisvft As DataRow = SearchForActiveTicket(sql_command, repjegyek(RepJegyIx).repjegy_szama, 1, "N")
                                         If Not IsNothing(aktualisvft) Then
                                             Select Case repjegyek(RepJegyIx).mir_tipus
-                                                Case TicketEnums.MIRType.VoidMIR
+                                                Case TicketEnums.MIRType.Void
                                                     SqlComm = "UPDATE istFlightTicket SET ft_SysActive=0, ft_Type='V' WHERE ft_UniId=" & aktualisvft.Item("ft_UniId").ToString
-                                                Case TicketEnums.MIRType.SpoiledMIR
+                                                Case TicketEnums.MIRType.Spoiled
                                                     SqlComm = "UPDATE istFlightTicket SET ft_SysActive=0, ft_Type='S' WHERE ft_UniId=" & aktualisvft.Item("ft_UniId").ToString
                                             End Select
                                             sql_command.CommandText = SqlComm
@@ -1111,11 +1103,11 @@ Public Class FlightTicketController
                                             End If
                                         Else
                                             Select Case repjegyek(RepJegyIx).mir_tipus
-                                                Case TicketEnums.MIRType.VoidMIR
+                                                Case TicketEnums.MIRType.Void
                                                     Logger.log("Void MIR received for unavailable ticket number " & repjegyek(RepJegyIx).repjegy_szama, "SaveTicketSQL", EventLogEntryType.Warning, False)
                                                     Me.NusqlLog(99, repjegyek(RepJegyIx), "SaveTicketsSQL()", repjegyek(RepJegyIx).filename, repjegyek(RepJegyIx).repjegy_szama, repjegyek(RepJegyIx).utas_neve)
                                                     Logger.Log2Mitenia(52, repjegyek(RepJegyIx).filename & " (" & repjegyek(RepJegyIx).repjegy_szama & ")")
-                                                Case TicketEnums.MIRType.SpoiledMIR
+                                                Case TicketEnums.MIRType.Spoiled
                                                     Logger.log("Spoiled MIR received for unavailable ticket number " & repjegyek(RepJegyIx).repjegy_szama, "SaveTicketSQL", EventLogEntryType.Warning, False)
                                                     Me.NusqlLog(99, repjegyek(RepJegyIx), "SaveTicketsSQL()", repjegyek(RepJegyIx).filename, repjegyek(RepJegyIx).repjegy_szama, repjegyek(RepJegyIx).utas_neve)
                                                     Logger.Log2Mitenia(56, repjegyek(RepJegyIx).filename & " (" & repjegyek(RepJegyIx).repjegy_szama & ")")
@@ -1123,7 +1115,7 @@ Public Class FlightTicketController
 
                                         End If
 
-                                    Case TicketEnums.MIRType.UnVoidMIR
+                                    Case TicketEnums.MIRType.Unvoid
                                         'Megkeresi az aktuális RepJegy rekordot:
                                         Dim aktualisuvft As DataRow = SearchForActiveTicket(sql_command, repjegyek(RepJegyIx).repjegy_szama, 0, "V")
                                         ' Only a voided ('V') record can be restored; spoiled

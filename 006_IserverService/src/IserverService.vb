@@ -485,7 +485,7 @@ Public Class IserverService
                         Logger.log("OSql command line: " & arguments.Replace(" -P " & konfig.GetSQLpassword & " -a ", " -P ***** -a "), "ProcessSQLscripts", EventLogEntryType.Information, True)
 
                         Dim iOsqlProcess As Process = New Process()
-                        Dim StartInfo As ProcessStartInfo = New ProcessStartInfo(arguments)
+                        Dim StartInfo As ProcessStartInfo = New ProcessStartInfo(konfig.OsqlURL, arguments.Substring(konfig.OsqlURL.Length + 3))
                         StartInfo.CreateNoWindow = True
                         StartInfo.UseShellExecute = False
                         StartInfo.RedirectStandardOutput = True
@@ -686,13 +686,13 @@ Public Class IserverService
         ' throw, and ReadXmlMailbox records that as SystemError.
         If NbDS.istFapadTicket.Rows.Count > 1 Then
             Logger.log("Unsupported number of Netbook reservations: " & NbDS.istFapadTicket.Rows.Count.ToString, "ProcessNetbookXML", EventLogEntryType.Warning, False)
-            Return Enums.XmlMailboxStatus.Unsupported
+            Return Enums.XmlMailboxStatus.Ignored
         End If
 
         '   EUROMONDIAL: Nem kell rögzíteni a nem LCC biztosítást
         If (CType(NbDS.istFapadTicket.Rows(0), Netbook.NetbookDS.istFapadTicketRow).fp_LCC.Length = 0) Or (CType(NbDS.istFapadTicket.Rows(0), Netbook.NetbookDS.istFapadTicketRow).fp_LCC = "0") Then
             Logger.log("Not LCC ticket ignored: " & CType(NbDS.istFapadTicket.Rows(0), Netbook.NetbookDS.istFapadTicketRow).fp_RecordLocator, "ProcessNetbookXml", EventLogEntryType.Warning, False)
-            Return Enums.XmlMailboxStatus.Unsupported
+            Return Enums.XmlMailboxStatus.Ignored
         End If
 
         nbsql = New Netbook.NetbookSQL(connection, NbDS)
@@ -700,7 +700,7 @@ Public Class IserverService
         i = nbsql.Save()
         Logger.log("Netbook XML: " & i.ToString & " new ticket(s) imported.", "ProcessNetbookXml", EventLogEntryType.Information, False)
 
-        Return Enums.XmlMailboxStatus.Ok
+        Return Enums.XmlMailboxStatus.Success
     End Function
 
     Private Function ProcessB2BXML(ByVal dr As DataRow) As Enums.XmlMailboxStatus
@@ -708,11 +708,14 @@ Public Class IserverService
         Dim myparser As New nu3b2bParser(dr.Item("xmlmail_XmlData"))
 
         Dim ris As New b2xReservationImport(myparser.StartParse(), Me.connection, Me.Mitenia)
-        ris.Save()
+        If ris.Save() <> 0 Then
+            Logger.log("B2B XML: Reservation faliure - not enough contingent.", "ProcessB2BXml", EventLogEntryType.Information, False)
+            Return Enums.XmlMailboxStatus.Ignored
+        End If
 
         Logger.log("B2B XML: 1 new reservation(s) imported successfully.", "ProcessB2BXml", EventLogEntryType.Information, False)
 
-        Return Enums.XmlMailboxStatus.Ok
+        Return Enums.XmlMailboxStatus.Success
     End Function
 
     Private Function ProcessB2CXML(ByVal dr As DataRow) As Enums.XmlMailboxStatus
@@ -725,10 +728,10 @@ Public Class IserverService
         ' Unsupported.
         If res = 0 Then
             Logger.log("B2C XML: 1 new reservation(s) imported successfully.", "ProcessB2CXml", EventLogEntryType.Information, False)
-            Return Enums.XmlMailboxStatus.Ok
+            Return Enums.XmlMailboxStatus.Success
         Else
             Logger.log("B2C XML: Reservation faliure - not enough contingent.", "ProcessB2CXml", EventLogEntryType.Information, False)
-            Return Enums.XmlMailboxStatus.Unsupported
+            Return Enums.XmlMailboxStatus.Ignored
         End If
 
     End Function
@@ -743,10 +746,10 @@ Public Class IserverService
             h.Add("command", "import")
             rc.DoCommand(Me, h)
             Logger.log("Individual reservation XML: 1 new reservation(s) imported successfully.", "ProcessIndividualReservation", EventLogEntryType.Information, False)
-            Return Enums.XmlMailboxStatus.Ok
+            Return Enums.XmlMailboxStatus.Success
         Catch ex As Exception
             Logger.log("Individual reservation XML: Reservation failure" & ex.ToString, "ProcessIndividualReservation", EventLogEntryType.Information, False)
-            Return Enums.XmlMailboxStatus.Unsupported
+            Return Enums.XmlMailboxStatus.Ignored
         End Try
     End Function
 
@@ -774,7 +777,7 @@ Public Class IserverService
                 Logger.log("Processing mail ID: " & XmlMail_UniId.ToString, "ReadXmlMailbox", EventLogEntryType.Information, True)
                 ' Each mail is marked Processing before its handler runs. The status message is
                 ' "OK" whatever status the handler returns.
-                SetXmlmailStatus(XmlMail_UniId, Enums.XmlMailboxStatus.Processing, "Ready")
+                SetXmlmailStatus(XmlMail_UniId, Enums.XmlMailboxStatus.Delivered, "Ready")
 
                 ' Each mail has its own Try block, so one bad message is recorded and the loop
                 ' moves on to the rest.
@@ -796,16 +799,16 @@ Public Class IserverService
 
                         Case Else
                             Logger.log("Unknown TypeCode[" & row.Item("xmlmail_TypeCode").ToString & "]", "ReadXmlMailbox", EventLogEntryType.Warning, False)
-                            SetXmlmailStatus(XmlMail_UniId, Enums.XmlMailboxStatus.Unknown, row.Item("xmlmail_TypeCode"))
+                            SetXmlmailStatus(XmlMail_UniId, Enums.XmlMailboxStatus.UnkownTypeCode, row.Item("xmlmail_TypeCode"))
 
                     End Select
 
                 Catch e As System.Xml.XmlException
-                    SetXmlmailStatus(XmlMail_UniId, Enums.XmlMailboxStatus.ParsingError, e.Message)
+                    SetXmlmailStatus(XmlMail_UniId, Enums.XmlMailboxStatus.ErrorInXml, e.Message)
 
                 Catch ex As Exception
                     Logger.log(ex.ToString, "ReadXmlMailbox", EventLogEntryType.Warning, False)
-                    SetXmlmailStatus(XmlMail_UniId, Enums.XmlMailboxStatus.SystemError, ex.ToString)
+                    SetXmlmailStatus(XmlMail_UniId, Enums.XmlMailboxStatus.IserverError, ex.ToString)
                     Logger.Log2Mitenia(46, ex.ToString)
 
                 End Try
@@ -821,7 +824,7 @@ Public Class IserverService
 
         Finally
             ' The status table is uploaded even when reading the mailbox failed.
-            jobber.SubmitJob(Enums.MiteniaNotifyMessageType.UploadTable, "XmlMailboxStatus")
+            jobber.SubmitJob(Enums.MiteniaNotifyMessageType.TableUpload, "XmlMailboxStatus")
 
         End Try
     End Function
@@ -830,7 +833,7 @@ Public Class IserverService
     ''' Every 30 minutes a download job is queued; the download itself runs on the JobTimer thread.
     ''' </summary>
     Private Sub MnbTimer_Elapsed(ByVal sender As System.Object, ByVal e As System.Timers.ElapsedEventArgs) Handles MnbTimer.Elapsed
-        jobber.SubmitJob(Enums.MiteniaNotifyMessageType.MnbDownload, "")
+        jobber.SubmitJob(Enums.MiteniaNotifyMessageType.MNBDownload, "")
     End Sub
 
     Private Function StripTags(ByVal HTML As String) As String
@@ -941,9 +944,8 @@ Public Class IserverService
         Logger.log("Starting Iserver Service " & Version, "OnStart", EventLogEntryType.Information, False)
         Logger.log("Running on .NET Framework " & System.Environment.Version.ToString, "OnStart", EventLogEntryType.Information, False)
 
-        ' ExecutingPath is the command line up to the last backslash, with a leading quote
-        ' removed. For example, "C:\Svc\iserver.exe" gives C:\Svc.
-        ExecutingPath = System.Environment.CommandLine.Substring(0, System.Environment.CommandLine.LastIndexOf("\"c))
+        ' ExecutingPath is the folder of the service's exe, also when a host program started it.
+        ExecutingPath = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
         If ExecutingPath.StartsWith("""") Then
             ExecutingPath = ExecutingPath.Substring(1)
         End If
@@ -992,8 +994,9 @@ Public Class IserverService
                 sql = SQL_CENTER_SELECT
                 CenterDT = Globals.ExecuteReader(sql, Nothing, Nothing, True, Nothing, -1)
                 CenterDT.TableName = "istCenter"
-                CenterDS1.Tables.Add(CenterDT)
                 CenterRow = CenterDT.Rows(0)
+                CenterDS1.Tables.Remove("istCenter")
+                CenterDS1.Tables.Add(CenterDT)
             Catch ex As Exception
                 Logger.log("SQL server error: " & ex.Message, "OnStart", EventLogEntryType.Warning, False)
                 Logger.log("Sleeping for 15 seconds...", "OnStart", EventLogEntryType.Information, False)
@@ -1061,15 +1064,15 @@ Public Class IserverService
         Dim cmd As Enums.IserverCustomCommand = CType(command, Enums.IserverCustomCommand)
         eLog.WriteEntry("Custom command received: " & cmd.ToString)
         Select Case cmd
-            Case Enums.IserverCustomCommand.UpdateConfig
-                jobber.SubmitJob(Enums.MiteniaNotifyMessageType.SelectAllTrunkTables, "")
-            Case Enums.IserverCustomCommand.ObjAvail
-                jobber.SubmitJob(Enums.MiteniaNotifyMessageType.TableMerge, "objAvail")
-            Case Enums.IserverCustomCommand.SelectAllTrunkTables
-                jobber.SubmitJob(Enums.MiteniaNotifyMessageType.UploadTable, "")
-            Case Enums.IserverCustomCommand.MiteniaNotifyMessage
-                jobber.SubmitJob(Enums.MiteniaNotifyMessageType.Update, "")
-            Case Enums.IserverCustomCommand.InsuranceSendInsurance
+            Case Enums.IserverCustomCommand.AllTrunkSync
+                jobber.SubmitJob(Enums.MiteniaNotifyMessageType.TrunkDataDownload, "")
+            Case Enums.IserverCustomCommand.MergeAvail
+                jobber.SubmitJob(Enums.MiteniaNotifyMessageType.MergeRecords, "objAvail")
+            Case Enums.IserverCustomCommand.AllTableUpload
+                jobber.SubmitJob(Enums.MiteniaNotifyMessageType.TableUpload, "")
+            Case Enums.IserverCustomCommand.UpdateDownload
+                jobber.SubmitJob(Enums.MiteniaNotifyMessageType.UpdateDownload, "")
+            Case Enums.IserverCustomCommand.InsuranceSending
                 '	irat kiküldés
                 If CBool(CenterRow.Item("center_InsuranceSending")) Then
                     jobber.SubmitJob(Enums.MiteniaNotifyMessageType.InsuranceSending, "")
@@ -1144,10 +1147,10 @@ Public Class IserverService
             jobResult = False
             Select Case j.type
 
-                Case Enums.MiteniaNotifyMessageType.MnbDownload
+                Case Enums.MiteniaNotifyMessageType.MNBDownload
                     jobResult = MnbDownload()
 
-                Case Enums.MiteniaNotifyMessageType.TableMerge
+                Case Enums.MiteniaNotifyMessageType.MergeRecords
                     ' Only objAvail is merged. Other names are logged and the job counts as done.
                     If j.message.Equals("objAvail") Then
                         jobResult = Mitenia.GetObjAvail()
@@ -1156,13 +1159,13 @@ Public Class IserverService
                         jobResult = True
                     End If
 
-                Case Enums.MiteniaNotifyMessageType.Update
+                Case Enums.MiteniaNotifyMessageType.UpdateDownload
                     jobResult = Mitenia.GetUpdates()
 
-                Case Enums.MiteniaNotifyMessageType.SelectAllTrunkTables
+                Case Enums.MiteniaNotifyMessageType.TrunkDataDownload
                     jobResult = Mitenia.SyncAllTrunkTables(j.message)
 
-                Case Enums.MiteniaNotifyMessageType.DownloadTimer
+                Case Enums.MiteniaNotifyMessageType.UpdateTimer
                     jobResult = Mitenia.DownloadTimer()
 
                 ' The names cross over. The SyncCenterConfig job reloads the local config table,
@@ -1174,7 +1177,7 @@ Public Class IserverService
                 Case Enums.MiteniaNotifyMessageType.UpdateCenterConfig
                     jobResult = Mitenia.SyncCenterConfig()
 
-                Case Enums.MiteniaNotifyMessageType.UploadTable
+                Case Enums.MiteniaNotifyMessageType.TableUpload
                     ' ha nincs megadva tabla, akkor mindent ami uploadolnivalo
                     If (j.message = "") Then
                         jobResult = Mitenia.UploadAllAllowedTable()
@@ -1182,7 +1185,7 @@ Public Class IserverService
                         jobResult = Mitenia.UploadTable(j.message)
                     End If
 
-                Case Enums.MiteniaNotifyMessageType.ImportFlighTicket
+                Case Enums.MiteniaNotifyMessageType.NewFlightTicketsAvailable
                     ' Unlike the mailbox and Colombus timers, FlightTicketTimer is not switched
                     ' back on here. The controller was given that timer object when it was built.
                     jobResult = Me.FT.ImportTickets()
@@ -1190,16 +1193,16 @@ Public Class IserverService
                 Case Enums.MiteniaNotifyMessageType.InsuranceSending
                     jobResult = Me.SendInsurance()
 
-                Case Enums.MiteniaNotifyMessageType.ImportColombus
+                Case Enums.MiteniaNotifyMessageType.NewColombusAvailable
                     jobResult = ImportColombus()
 
-                Case Enums.MiteniaNotifyMessageType.XmlMailbox
+                Case Enums.MiteniaNotifyMessageType.YouHaveXmlMail
                     jobResult = ReadXmlMailbox()
                     ' XmlMailTimer_Elapsed turned the timer off when it queued this job. Turning
                     ' it back on only here means at most one mailbox job is pending at a time.
                     XmlMailTimer.Enabled = True  '   Csak ha előtte volt híváskor, akkor!
 
-                Case Enums.MiteniaNotifyMessageType.AgentLastRun
+                Case Enums.MiteniaNotifyMessageType.LastAgentCycleUpdate
                     jobResult = UpdateAgantLastRun()
 
                 Case Else
@@ -1252,7 +1255,7 @@ Public Class IserverService
     End Sub
 
     Private Sub UploadTimer_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles UploadTimer.Elapsed
-        jobber.SubmitJob(Enums.MiteniaNotifyMessageType.UploadTable, "")
+        jobber.SubmitJob(Enums.MiteniaNotifyMessageType.TableUpload, "")
     End Sub
 
     Private Sub FlightTicketTimer_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles FlightTicketTimer.Elapsed
@@ -1264,13 +1267,13 @@ Public Class IserverService
             crs_path = crs_path & "\"
         End If
 
-        Dim n() As String = FlightTicket.TicketFileNames.GetTicketNames(crs_path, FlightTicket.TicketEnums.SupportedTickets.Sabre)
+        Dim n() As String = FlightTicket.TicketFileNames.GetTicketNames(crs_path, FlightTicket.TicketEnums.SupportedTickets.Galileo)
         Dim m() As String = FlightTicket.TicketFileNames.GetTicketNames(crs_path, FlightTicket.TicketEnums.SupportedTickets.Amadeus)
 
-        ' Sabre and Amadeus files both trigger the import. The timer is switched off so that only
+        ' Galileo and Amadeus files both trigger the import. The timer is switched off so that only
         ' one import job is queued.
         If n.Length > 0 Or m.Length > 0 Then
-            jobber.SubmitJob(Enums.MiteniaNotifyMessageType.ImportFlighTicket, "")
+            jobber.SubmitJob(Enums.MiteniaNotifyMessageType.NewFlightTicketsAvailable, "")
             FlightTicketTimer.Enabled = False
         End If
     End Sub
@@ -1301,7 +1304,7 @@ Public Class IserverService
         Dim count As Integer = Globals.ExecuteScalar(SQL_CHECK_XMLMAIL, connection, False)
 
         If count > 0 Then
-            jobber.SubmitJob(Enums.MiteniaNotifyMessageType.XmlMailbox, "")
+            jobber.SubmitJob(Enums.MiteniaNotifyMessageType.YouHaveXmlMail, "")
             XmlMailTimer.Enabled = False
         End If
     End Sub
@@ -1317,7 +1320,7 @@ Public Class IserverService
         Dim n() As String = Directory.GetFiles(colpath, "*.*")
 
         If n.Length > 0 Then
-            jobber.SubmitJob(Enums.MiteniaNotifyMessageType.ImportColombus, "")
+            jobber.SubmitJob(Enums.MiteniaNotifyMessageType.NewColombusAvailable, "")
             ColombusTimer.Enabled = False
         End If
 

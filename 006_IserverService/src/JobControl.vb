@@ -41,12 +41,12 @@ Public Class JobControl
     ''' the first can be dropped as a repeat.
     ''' </summary>
     Public Sub DropDefaultJobs()
-        SubmitJob(CaltaVik.Enums.MiteniaNotifyMessageType.ACTIVATE_NOTIFY)
-        SubmitJob(CaltaVik.Enums.MiteniaNotifyMessageType.DEACTIVATE_NOTIFY)
-        SubmitJob(CaltaVik.Enums.MiteniaNotifyMessageType.UPDATE_CONFIG)
-        SubmitJob(CaltaVik.Enums.MiteniaNotifyMessageType.CLEAN_TABLE, "objAvail")
-        SubmitJob(CaltaVik.Enums.MiteniaNotifyMessageType.SHUTDOWN_SOON)
-        SubmitJob(CaltaVik.Enums.MiteniaNotifyMessageType.PING)
+        SubmitJob(CaltaVik.Enums.MiteniaNotifyMessageType.UpdateTimer)
+        SubmitJob(CaltaVik.Enums.MiteniaNotifyMessageType.TrunkDataDownload)
+        SubmitJob(CaltaVik.Enums.MiteniaNotifyMessageType.UpdateDownload)
+        SubmitJob(CaltaVik.Enums.MiteniaNotifyMessageType.MergeRecords, "objAvail")
+        SubmitJob(CaltaVik.Enums.MiteniaNotifyMessageType.TableUpload)
+        SubmitJob(CaltaVik.Enums.MiteniaNotifyMessageType.LastAgentCycleUpdate)
     End Sub
 
     ''' <summary>

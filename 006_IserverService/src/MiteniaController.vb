@@ -182,7 +182,7 @@ Public Class MiteniaController
             Return False
         End If
 
-        user_tmp = Environment.GetEnvironmentVariable("temp")
+        user_tmp = IO.Path.GetTempPath()
         If user_tmp.Length = 0 Then user_tmp = Environment.CurrentDirectory
 
         upd_dir = CenterRow.Item("center_UpdateDir")
@@ -253,7 +253,7 @@ Public Class MiteniaController
                     Else
                         ' Update removal
                         If dRow.Item("update_ProgramVersion").length > 0 Then
-                            prevusertmp_str = upd_dir + dRow.Item("update_ProgramURL")
+                            prevusertmp_str = IO.Path.Combine(upd_dir, dRow.Item("update_ProgramURL"))
                             If IsInsideFolder(upd_dir, prevusertmp_str) Then
                                 IO.File.Delete(prevusertmp_str)
                             Else
@@ -377,7 +377,7 @@ Public Class MiteniaController
             End Try
             Logger.log(ex.ToString, "GetObjAvail", EventLogEntryType.Warning, False)
 
-            Return True
+            Return False
         End Try
     End Function
 
@@ -611,7 +611,7 @@ Public Class MiteniaController
             Catch exInner As InvalidOperationException
             End Try
             s.SyncTableEnd(nuttable, False, (num_rows + num_updaterows + num_removedrows), "Error: " & ex.ToString)
-            Return True
+            Return False
         Finally
             If sqlcon.State <> ConnectionState.Closed Then sqlcon.Close()
         End Try
@@ -729,7 +729,7 @@ Public Class MiteniaController
         Dim sqldatafetstr As String
         Dim s As String
 
-        Dim tlu As Date
+        Dim tlu As Object
 
         Try
             If table.EndsWith("View") Then
@@ -765,7 +765,7 @@ Public Class MiteniaController
             s = "EXEC istMiteniaSynchronizeSP_Update '" & isttable & "', 1, 0"
             tlu = Globals.ExecuteScalar(s, Nothing, True)
 
-            If Not IsNothing(tlu) Then
+            If Not IsNothing(tlu) AndAlso Not IsDBNull(tlu) Then
                 sqldatafetstr = "SELECT " & tabledr("utable_Select") & " FROM " & isttable & " WHERE " & prefix & "_ts > '" & Globals.DateTime2SQL(tlu) & "'"
                 Logger.log("(" + table + ") Executing SQL: " + sqldatafetstr, "UploadTable", EventLogEntryType.Information, True)
                 Dim uploaddt As DataTable = Globals.ExecuteReader(sqldatafetstr, Nothing, Nothing, True, Nothing, -1)

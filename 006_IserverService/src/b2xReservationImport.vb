@@ -100,7 +100,7 @@ Public Class b2xReservationImport
             ResId = sqlCmd.ExecuteScalar
             sqlCmd.CommandText = "INSERT INTO istImportedReservationXML (impresxml_res_TechId, impresxml_String) VALUES (" & ResId.ToString & " ,'" & SqlText(row.res_XML) & "')"
             sqlCmd.ExecuteNonQuery()
-            If Not ResIdMap.Contains(row.res_UniId) Then ResIdMap.Add(row.res_TechId, ResId)
+            If Not ResIdMap.Contains(row.res_TechId) Then ResIdMap.Add(row.res_TechId, ResId)
         Next row
         Return True
     End Function
@@ -221,7 +221,7 @@ Public Class b2xReservationImport
                         ", @resdet_supply_UniId = " & row.resdet_supply_UniId.ToString & _
                         ", @resdet_realizeservice_TechId = " & row.resdet_realizeservice_TechId.ToString & _
                         ", @resdet_client_TechId = " & row.resdet_client_TechId.ToString & _
-                        ", @resdet_DiscountPercent = " & row.resdet_Discount.ToString.Replace(",", ".") & _
+                        ", @resdet_DiscountPercent = " & row.resdet_DiscountPercent.ToString.Replace(",", ".") & _
                         ", @resdet_DiscountPercentBit = " & IIf(row.resdet_DiscountPercentBit, "1", "0") & _
                         ", @resdet_BrokeragePercent = " & row.resdet_BrokeragePercent.ToString.Replace(",", ".") & _
                         ", @resdet_BrokeragePercentBit = " & IIf(row.resdet_BrokeragePercentBit, "1", "0") & _

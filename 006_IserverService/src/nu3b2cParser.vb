@@ -32,7 +32,7 @@ Public Class nu3b2cParser
         FilldsB2CXML(xmlStr)
 
         Me.xmlStr = xmlStr
-        sqlconn = sqlconn
+        Me.sqlconn = sqlconn
     End Sub
 
     Private Sub FilldsB2CXML(ByVal xmlstr As String)
