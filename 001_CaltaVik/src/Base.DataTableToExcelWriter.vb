@@ -72,8 +72,8 @@ Public Class DataTableToExcelWriter
 #Region "Styles."
 	Private Sub CreateWorksheetStyles()
 		Dim decimalStyle As New WorksheetStyle(STYLE_ID_DECIMAL)
-		' This format uses a space for digit grouping and a comma for decimals.
-		decimalStyle.NumberFormat = "# ##0,00"
+		' Excel keeps format codes in the invariant notation and shows them in the user's locale.
+		decimalStyle.NumberFormat = "#,##0.00"
 		m_Book.Styles.Add(decimalStyle)
 
 		Dim integerStyle As New WorksheetStyle(STYLE_ID_INTEGER)
@@ -139,7 +139,7 @@ Public Class DataTableToExcelWriter
            For Each dataColumn As DataColumn In m_Table.Columns
                value = sourceRow.Item(dataColumn.ColumnName)
                If Me.IsColumnHaveAlias(dataColumn.ColumnName) Then
-                   destRow.Cells.Add(New WorksheetCell(Me.GetValue(dataColumn, value), GetStyleId(dataColumn.DataType)))
+                   destRow.Cells.Add(New WorksheetCell(Me.GetValue(dataColumn, value), IIf(GetStyleId(dataColumn.DataType) = STYLE_ID_STRING Or Convert.IsDBNull(value), DataType.String, DataType.Number), GetStyleId(dataColumn.DataType)))
                End If
 
            Next
@@ -147,11 +147,13 @@ Public Class DataTableToExcelWriter
 
        Private Function GetValue(ByVal column As DataColumn, ByVal value As Object) As String
            ' DBNull becomes an empty cell, and Booleans become TRUE_VALUE or FALSE_VALUE text.
-           ' Every value is written as text.
+           ' Numbers of the number styles are written in invariant notation for Number cells.
            If Convert.IsDBNull(value) Then
                value = String.Empty
            ElseIf column.DataType Is GetType(Boolean) Then
                value = IIf(CBool(value) = True, TRUE_VALUE, FALSE_VALUE)
+           ElseIf GetStyleId(column.DataType) <> STYLE_ID_STRING Then
+               value = Convert.ToString(value, Globalization.CultureInfo.InvariantCulture)
            End If
            Return value.ToString
        End Function

@@ -51,6 +51,7 @@ Public Class FinanceToolInitClass
         _CurrencyUniId = CurrencyUniId
         _CallFormName = CallFormName
         _ID = ID
+        _PaymentModeUniId = PaymentModeUniId
     End Sub
 
     ''' <summary>
@@ -64,6 +65,7 @@ Public Class FinanceToolInitClass
         _CurrencyUniId = CurrencyUniId
         _CallFormName = CallFormName
         _ID = ID
+        _PaymentModeUniId = PaymentModeUniId
         _ReservationType = ReservationType
     End Sub
 
@@ -78,6 +80,7 @@ Public Class FinanceToolInitClass
         _CurrencyUniId = CurrencyUniId
         _CallFormName = CallFormName
         _ID = ID
+        _PaymentModeUniId = PaymentModeUniId
         _ReservationType = ReservationType
         _InvoiceableSum = InvoiceableSum
 
@@ -231,7 +234,7 @@ Public Class FinanceToolInitClass
             Return _SumEnabled
         End Get
         Set(ByVal Value As Boolean)
-            _SumEnabled = False
+            _SumEnabled = Value
         End Set
     End Property
 

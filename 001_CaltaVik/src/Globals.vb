@@ -366,7 +366,7 @@ Public Class Globals
     End Function
 
     Public Shared Function CustomRound(ByVal number As Decimal) As Decimal
-        Return Math.Round(number / 5) * 5
+        Return Math.Round(number / 5, MidpointRounding.AwayFromZero) * 5
     End Function
 
     Public Shared Function DateToSqlDateString(ByVal d As DateTime) As String
@@ -389,8 +389,8 @@ Public Class Globals
         Dim ret As String = ""
 
         ret += d.Year.ToString
-        ret += d.Month.ToString
-        ret += d.Day.ToString
+        ret += d.Month.ToString("00")
+        ret += d.Day.ToString("00")
 
         Return ret
     End Function
@@ -1294,7 +1294,7 @@ Public Class Globals
     Public Shared Function str2dbl(ByVal s As String) As Double
         Dim e As Exception
         Try
-            Return Double.Parse(s, _
+            Return Double.Parse(s.Replace(",", "."), _
                 System.Globalization.CultureInfo.CreateSpecificCulture("en-US"))
         Catch e
             Return 0
@@ -1425,6 +1425,7 @@ Public Class Globals
     Public Shared Function String2Decimal(ByVal str As String) As Decimal
         Dim e As Exception
         Try
+            If str.Contains(".") And str.Contains(",") Then str = str.Replace(IIf(str.LastIndexOf(",") > str.LastIndexOf("."), ".", ","), "")
             If System.Globalization.NumberFormatInfo.CurrentInfo.CurrencyDecimalSeparator = "," Then
                 Return Decimal.Parse(str.Replace(".", ","))
             ElseIf System.Globalization.NumberFormatInfo.CurrentInfo.CurrencyDecimalSeparator = "." Then

@@ -256,13 +256,14 @@ Public Class InvoiceClass
 
             'Tételek másolása a forrás számlából az ideiglenes táblába
             Dim strW As String = " "
-            ' Adds one " AND invdet_UniId=<id>" per selected row, for example " AND
-            ' invdet_UniId=5". An empty table leaves a single space.
+            ' Gives " AND (invdet_UniId=5 OR invdet_UniId=6)" for the selected rows. An empty
+            ' table leaves a single space.
             For n As Integer = 0 To CorrectionTable.Rows.Count - 1
                 Dim r As DataRow
                 r = CorrectionTable.Rows(n)
-                strW &= " AND invdet_UniId=" & r("invdet_UniId").ToString
+                strW &= IIf(n = 0, " AND (", " OR ") & "invdet_UniId=" & r("invdet_UniId").ToString
             Next
+            If CorrectionTable.Rows.Count > 0 Then strW &= ")"
 
             SQLStr = "EXEC [dbo].[istInvoiceDetailSP_Duplicate] " & Me.MyID.ToString & ", " & NewInvUniId.ToString() & ", '" & strW & "'"
 

@@ -44,14 +44,14 @@ Public Class PositionNumber
 
                 posNumber += res_DateTo.Year.ToString.Substring(2, 2)
                 posNumber += IIf(res_DateTo.Month.ToString.Length = 1, "0", "") + res_DateTo.Month.ToString
-                posNumber += IIf(res_DateTo.Day.ToString.Length = 1, "0", "") + res_DateTo.Day.ToString
+                posNumber += IIf(res_DateTo.Day.ToString.Length = 1, "0", "") + res_DateTo.Day.ToString + "-"
 
             End If
 
         Next
 
-        ' An empty code leaves "--", and this collapses it to one dash.
-        posNumber = posNumber.ToString.Replace("--", "-")
+        ' Empty codes leave runs of dashes, and this collapses each run to one dash.
+        posNumber = System.Text.RegularExpressions.Regex.Replace(posNumber, "-{2,}", "-")
         If posNumber.ToString.Substring(0, 1) = "-" Then
 
             posNumber = posNumber.ToString.Substring(1)

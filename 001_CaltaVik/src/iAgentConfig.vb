@@ -77,7 +77,7 @@ Public Class iAgentConfig
 	<System.ComponentModel.Description("SQL kapcsolat csomagmérete."), System.ComponentModel.Category("SQL")> _
 	Public Property SQLPacketSize() As Integer
 		Get
-			If IsDBNull(ds.Tables("konfigT").Rows(0)("sql_packetsize")) Then Return 0
+			If IsDBNull(ds.Tables("konfigT").Rows(0)("sql_packetsize")) Then Return 8000
 			Return (ds.Tables("konfigT").Rows(0)("sql_packetsize"))
 		End Get
 		Set(ByVal Value As Integer)
@@ -89,7 +89,7 @@ Public Class iAgentConfig
 	<System.ComponentModel.Description("Időkorlát mérete."), System.ComponentModel.Category("SQL")> _
 	Public Property SQLTimeOut() As Integer
 		Get
-			If IsDBNull(ds.Tables("konfigT").Rows(0)("sql_timeout")) Then Return 0
+			If IsDBNull(ds.Tables("konfigT").Rows(0)("sql_timeout")) Then Return 15
 			Return (ds.Tables("konfigT").Rows(0)("sql_timeout"))
 		End Get
 		Set(ByVal Value As Integer)

@@ -1,4 +1,3 @@
-Imports Netbook.SQL
 Imports CaltaVik
 Imports System.Xml
 
@@ -1009,11 +1008,11 @@ Public Class NetBookParser
         '        22
         '    8 9 0 1 2 3 4 5
 
-        If dates.Length >= 18 Then
+        If dates.Length >= 19 Then
             Return New DateTime(Int32.Parse(dates.Substring(0, 4)), Int32.Parse(dates.Substring(5, 2)), _
                 Int32.Parse(dates.Substring(8, 2)), Int32.Parse(dates.Substring(11, 2)), _
                 Int32.Parse(dates.Substring(14, 2)), Int32.Parse(dates.Substring(17, 2)))
-        ElseIf dates.Length >= 15 Then
+        ElseIf dates.Length >= 16 Then
             Return New DateTime(Int32.Parse(dates.Substring(0, 4)), Int32.Parse(dates.Substring(5, 2)), _
                 Int32.Parse(dates.Substring(8, 2)), Int32.Parse(dates.Substring(11, 2)), _
                 Int32.Parse(dates.Substring(14, 2)), 0)
@@ -1065,7 +1064,7 @@ Public Class NetBookParser
         Next
 
         ' The final arrival code closes the route string.
-        res += AirportCodeFromUniId(CType(utak.Rows(utak.Rows.Count - 1).Item("fpseg_arrivalairport_UniId"), Integer))
+        If utak.Rows.Count > 0 Then res += AirportCodeFromUniId(CType(utak.Rows(utak.Rows.Count - 1).Item("fpseg_arrivalairport_UniId"), Integer))
 
         Return res
     End Function

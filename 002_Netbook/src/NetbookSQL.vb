@@ -62,7 +62,7 @@ End Sub
 ''' <summary>
 ''' Writes the header, fare, passenger and segment tables inside one transaction. The connection is
 ''' always left closed, even if it was open on entry. No exception is caught here, so any failure
-''' reaches the caller after the connection is closed.
+''' reaches the caller after the connection is closed. Returns the number of ticket rows written.
 ''' </summary>
 Public Function Save() As Int32
     Try
@@ -104,7 +104,7 @@ Public Function Save() As Int32
         ' The header goes first because the child rows take its key. Update runs the insert,
         ' update or delete procedure for each row according to its RowState and skips unchanged
         ' rows.
-        Me.FapadTicketDA.Update(Me.FapadTicketDS1.istFapadTicket)
+        Dim saved As Int32 = Me.FapadTicketDA.Update(Me.FapadTicketDS1.istFapadTicket)
         ' Only the first header row supplies the key, so one call saves one booking and every
         ' child row is attached to it. An empty header table makes Rows(0) throw, and a DBNull key
         ' makes CInt throw. Both happen before any child row is written. The insert command
@@ -133,6 +133,7 @@ Public Function Save() As Int32
         ' Nothing becomes durable until this commit, and an exception in any earlier step skips
         ' it.
         Transaction.Commit()
+        Return saved
 
     Finally
         ' This runs on success and on failure alike, so the caller always gets the connection back

@@ -72,6 +72,7 @@ Partial Class Manager
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
+            EventLog1.Dispose() 'Mono's file event log: its watcher must not be left to the finalizer at exit
         End If
         MyBase.Dispose(disposing)
     End Sub

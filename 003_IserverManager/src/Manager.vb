@@ -266,7 +266,8 @@ Public Class Manager
         ShowInTaskbar = False
     End Sub
 
-    Private Sub Quit_MenuItem_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles Quit_MenuItem.Click
+    Private Sub Quit_MenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Quit_MenuItem.Click
+        EventLog1.Dispose() 'as in Dispose: End runs the finalizers
         End
     End Sub
 
@@ -312,9 +313,9 @@ Public Class Manager
     End Sub
 
     Private Sub C1Command5_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles C1Command5.Click
-        ' Every process whose name equals the service name is killed. This matches only when the
-        ' executable name without extension equals the service name.
-        For Each pProcess As Diagnostics.Process In Diagnostics.Process.GetProcessesByName(sc.ServiceName)
+        ' The service's process is killed, found by the id the service manager stand-in reports:
+        ' under Mono every service process is named mono, not after the service.
+        For Each pProcess As Diagnostics.Process In sc.GetProcesses()
             pProcess.Kill()
         Next
     End Sub

@@ -377,7 +377,7 @@ Public Class AmadeusParser
                 repjegyek(i) = New Globals.Ticket(TicketEnums.SupportedTickets.Amadeus)
                 repjegyek(i).filename = New FileInfo(filename).Name
                 repjegyek(i).megtett_tav = 0
-                repjegyek(i).crs_code = CRSCodes.AMADEUS
+                repjegyek(i).crs_code = CaltaVik.Enums.SupportedCRS.Amadeus
 
                 ' A refund AIR takes priority over a VOID tag.
                 If AIROPT = "RF" Then
@@ -826,7 +826,7 @@ Public Class AmadeusParser
                 If debug Then Console.WriteLine("--== T- segment found  ==--")
                 LoadTSegmentData(f)
                 With repjegyek(CollectedPassangers - 1)
-                    .elektronikus_jegy = ("EKUP".IndexOf(TKTTYPE) > 0)
+                    .elektronikus_jegy = ("EKUP".IndexOf(TKTTYPE) >= 0)
                     .repjegy_szama = TKTNBR
                     .csatlakozo_szamveg = DIGIT
                 End With
@@ -966,7 +966,7 @@ Public Class AmadeusParser
                 ' line was already copied to rogzites_datuma and is not read again here.
                 AIRDTE = New Date(ev, h, m, Indulas, Arkezes, 0)
             End If
-            If fields.Length > 7 Then
+            If fields.Length > 10 Then
                 MEAL = fields(8).Trim
                 Try
                     ' An unparseable stop count leaves NBRSTOP at 0.
@@ -974,7 +974,7 @@ Public Class AmadeusParser
                 Catch ex As FormatException
                 End Try
                 EQUIP = fields(10)
-                If fields.Length > 13 Then
+                If fields.Length > 17 Then
                     BAGALL = fields(13).Trim
                     CKINTRM = fields(14).Trim
                     If fields(15).Length >= 5 Then
@@ -994,7 +994,7 @@ Public Class AmadeusParser
                         ' Flight duration is HHMM: 0215 gives 2 hours 15 minutes.
                         FLTDUR = New TimeSpan(Integer.Parse(fields(17).Substring(0, 2)), Integer.Parse(fields(17).Substring(2, 2)), 0)
                     End If
-                    If fields.Length > 18 Then
+                    If fields.Length > 19 Then
                         NONSMOK = fields(18)(0)
                         MLTPM = Integer.Parse(fields(19))
                     End If

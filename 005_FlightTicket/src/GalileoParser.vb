@@ -113,10 +113,10 @@ Public Class GalileoParser
 
 
             'ameddig nem uresek a sorok vagyis van meg beolvasni valo
-            While actline.Length > 0 AndAlso lines_enum.MoveNext
+            While actline.Length > 0
                 lines(linenum) = actline
                 linenum = linenum + 1
-                actline = lines_enum.Current
+                actline = If(lines_enum.MoveNext, lines_enum.Current, "")
             End While
 
             If linenum = 0 Then Exit Do
@@ -173,10 +173,10 @@ Public Class GalileoParser
         T50DML = str2int32(lines(2).Substring(15, 1))
         tmpstr = lines(2).Substring(3, 12)
         ' T50DML is the number of implied decimal digits, not a separator character. With DML 2,
-        ' "000000012345" becomes "0000000123,45". CType parses with the current culture, so this
-        ' relies on comma being the decimal separator.
-        tmpstr = tmpstr.Insert(tmpstr.Length - T50DML, ",")
-        T50FAR = CType(tmpstr, Double)
+        ' "000000012345" becomes "0000000123.45", which str2dbl reads with the en-US culture
+        ' whatever culture the program runs with.
+        tmpstr = tmpstr.Insert(tmpstr.Length - T50DML, ".")
+        T50FAR = str2dbl(tmpstr)
         T50PGN = Integer.Parse(lines(4).Substring(6, 3))
         T50WLN = Integer.Parse(lines(4).Substring(12, 3))
 
@@ -417,9 +417,9 @@ Public Class GalileoParser
                     ' When the two currency fields match, the first amount is used; otherwise the
                     ' amount at column 38 is. The stored currency is always the second one.
                     If str5 = str Then
-                        If str2.Length > 0 Then repjegyek(i).ar = CType(str2, Double) Else repjegyek(i).ar = 0
+                        If str2.Length > 0 Then repjegyek(i).ar = str2dbl(str2) Else repjegyek(i).ar = 0
                     Else
-                        If linebuffer.Length > 0 Then repjegyek(i).ar = CType(linebuffer, Double) Else repjegyek(i).ar = 0
+                        If linebuffer.Length > 0 Then repjegyek(i).ar = str2dbl(linebuffer) Else repjegyek(i).ar = 0
                     End If
                     repjegyek(i).valuta = str
                     repjegyek(i).repteri_illetek = 0
@@ -439,7 +439,7 @@ Public Class GalileoParser
                             With repjegyek(i)
                                 .taxok(k - 1).type = lines(j).Substring(ix + 11, 2).Trim()
                                 Try
-                                    .taxok(k - 1).amount = CType(lines(j).Substring(ix + 3, 8).Trim(), Double)
+                                    .taxok(k - 1).amount = str2dbl(lines(j).Substring(ix + 3, 8).Trim())
                                 Catch ex As InvalidCastException
                                     .taxok(k - 1).amount = 0
                                 End Try
@@ -465,7 +465,7 @@ Public Class GalileoParser
                         For k = 2 To UBound(repjegyek(i).taxok)
                             repjegyek(i).taxok(k) = New Tax
                             Try
-                                repjegyek(i).taxok(k).amount = CType(lines(j + 1).Substring(((k - 2) * 10) + 3, 8).Trim, Double)
+                                repjegyek(i).taxok(k).amount = str2dbl(lines(j + 1).Substring(((k - 2) * 10) + 3, 8).Trim)
                             Catch ex As InvalidCastException
                                 repjegyek(i).taxok(k).amount = 0
                             End Try
@@ -526,7 +526,7 @@ Public Class GalileoParser
                 For k = 0 To linenum - 1
                     tiFound = False
                     Select Case lines(k).Substring(0, 3)
-                        Case "TI:" : A10TIT = lines(k).Substring(6, 10) : A10OTF = CType(lines(k + 1).Substring(3, 12), Decimal) : tiFound = True
+                        Case "TI:" : A10TIT = lines(k).Substring(6, 10) : A10OTF = str2dbl(lines(k + 1).Substring(3, 12)) : tiFound = True
                     End Select
                     If tiFound Then
                         Select Case A10TYP
@@ -537,7 +537,7 @@ Public Class GalileoParser
                                 repjegyek(j).csere_tipusa = TicketEnums.ExchangeType.Unknown
                         End Select
                         repjegyek(j).csere_jegyszam = A10TIT
-                        repjegyek(j).csere_jegyar = str2dbl(CType(A10OTF, String))
+                        repjegyek(j).csere_jegyar = A10OTF
                         j = j + 1
                     End If
                 Next
@@ -560,7 +560,7 @@ Public Class GalileoParser
             ' and amounts are not split between passengers.
             For k = 0 To linenum - 1
                 A11TYP = lines(k).Substring(3, 2).Trim()
-                A11AMT = CType(lines(k).Substring(5, 12), Double)
+                A11AMT = str2dbl(lines(k).Substring(5, 12))
                 A11CCC = lines(k).Substring(18, 2).Trim()
                 A11CCN = lines(k).Substring(20, 20).Trim()
                 A11EXP = lines(k).Substring(40, 4).Trim()
@@ -663,7 +663,7 @@ Public Class GalileoParser
 
         If ReadNextBlock("A21", lines, linenum) Then
             ' A21 overrides the fare taken from A07, for every ticket.
-            jegyar = CType(lines(0).Substring(6, 12), Double)
+            jegyar = str2dbl(lines(0).Substring(6, 12))
             For i = akt_repjegy To UBound(repjegyek)
                 repjegyek(i).ar = jegyar
             Next
@@ -683,7 +683,7 @@ Public Class GalileoParser
                 ' For refunds, the fare is the sum of the three A23 amounts. It replaces every
                 ' fare, currency, markup and tax value set earlier.
                 repjegyek(i).ar = str2dbl(A23PFA) + str2dbl(A23CAU) + str2dbl(A23CSAU)
-                repjegyek(i).repteri_illetek = A23RAA
+                repjegyek(i).repteri_illetek = str2dbl(A23RAA)
             Next
         Else
             If T50IN12.Equals("R"c) Then
@@ -742,11 +742,11 @@ Public Class GalileoParser
                         tmpstr = lines(sor).Substring(10, 12).Trim() ' Jegyar uzemanyag nelkul
 
                         If lines(sor + 1).Substring(0, 3) = "OB:" Then
-                            str4 = lines(sor + 1).Substring(2, 8).Trim() ' Uzemanyag ara
+                            str4 = lines(sor + 1).Substring(3, 8).Trim() ' Uzemanyag ara
                             If tmpstr <> "" Then
-                                ReadA27Fare = Convert.ToDouble(tmpstr.Replace(".", ","))
+                                ReadA27Fare = str2dbl(tmpstr)
                             Else
-                                ReadA27Fare = Convert.ToDouble(str4.Replace(".", ","))
+                                ReadA27Fare = str2dbl(str4)
                             End If
 
                             Exit Function

@@ -47,4 +47,14 @@ Public Class TicketFileNames
         Return filenames
     End Function
 
+    ''' <summary>
+    ''' Directory.GetFiles for a "*.ext" pattern with the extension matched in any case and the names
+    ''' in name order, as Windows lists them: on Linux "*.air" would miss 00000041.AIR.
+    ''' </summary>
+    Private Shared Function GetFiles(ByVal path As String, ByVal pattern As String) As String()
+        Dim names() As String = Array.FindAll(System.IO.Directory.GetFiles(path), Function(f) f.ToLower.EndsWith(pattern.Substring(1)))
+        Array.Sort(names, StringComparer.OrdinalIgnoreCase)
+        Return names
+    End Function
+
 End Class

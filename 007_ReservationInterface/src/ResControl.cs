@@ -3,7 +3,6 @@ using System.Data;
 using System.Data.SqlClient;
 using System.Collections;
 using CaltaVik;
-using Utils;
 
 namespace ReservationInterface
 {
@@ -212,7 +211,7 @@ namespace ReservationInterface
 			cmd.Connection = _conn;
 			// The log command joins the model's current transaction, if any, so the entry is
 			// written in the same unit of work as the save.
-			cmd.Transaction = Model.Transaction;
+			cmd.Transaction = ResModel.Transaction;
 			if (cmd.Connection.State != ConnectionState.Open)
 				cmd.Connection.Open();
 

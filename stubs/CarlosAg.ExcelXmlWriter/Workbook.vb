@@ -1,7 +1,7 @@
 ' Stand-in for the CarlosAg.ExcelXmlWriter library, written from its callers in this repository:
 ' only the members they use. It writes an Excel 2003 XML workbook (SpreadsheetML): Styles, then each
-' Worksheet with its Table of Rows of Cells; every cell holds text (ss:Type="String") and may name a
-' style by id.
+' Worksheet with its Table of Rows of Cells; a cell holds text (ss:Type="String") or a number
+' (ss:Type="Number", invariant notation) and may name a style by id.
 
 Public Class Workbook
     Friend Const SS As String = "urn:schemas-microsoft-com:office:spreadsheet"
@@ -142,8 +142,14 @@ Public Class WorksheetCellCollection
     End Function
 End Class
 
+Public Enum DataType
+    [String]
+    Number
+End Enum
+
 Public Class WorksheetCell
     Private ReadOnly _text As String
+    Private ReadOnly _type As DataType
     Private ReadOnly _styleID As String
 
     Public Sub New(ByVal text As String)
@@ -151,7 +157,12 @@ Public Class WorksheetCell
     End Sub
 
     Public Sub New(ByVal text As String, ByVal styleID As String)
+        Me.New(text, DataType.String, styleID)
+    End Sub
+
+    Public Sub New(ByVal text As String, ByVal type As DataType, ByVal styleID As String)
         _text = text
+        _type = type
         _styleID = styleID
     End Sub
 
@@ -159,7 +170,7 @@ Public Class WorksheetCell
         w.WriteStartElement("", "Cell", Workbook.SS)
         If Not String.IsNullOrEmpty(_styleID) Then w.WriteAttributeString("ss", "StyleID", Workbook.SS, _styleID)
         w.WriteStartElement("", "Data", Workbook.SS)
-        w.WriteAttributeString("ss", "Type", Workbook.SS, "String")
+        w.WriteAttributeString("ss", "Type", Workbook.SS, _type.ToString())
         w.WriteString(If(_text, ""))
         w.WriteEndElement()
         w.WriteEndElement()

@@ -25,7 +25,8 @@ Namespace SignatureUtils
             Dim sgndXml As New SignedXml
             sgndXml.SigningKey = key
             Dim dobj As New DataObject
-            dobj.Data = doc.ChildNodes
+            ' The XPath node set leaves out an <?xml?> declaration, which cannot go inside Object.
+            dobj.Data = doc.SelectNodes("/node()")
             dobj.Id = dataObjectId
             sgndXml.AddObject(dobj)
 
@@ -39,10 +40,9 @@ Namespace SignatureUtils
             Dim sgndDocStr As String = sgnt.OuterXml
 
             Dim sgndDoc As New XmlDocument
-            sgndDoc.LoadXml(sgndDocStr)
-            ' This is set after LoadXml, so it governs later Save and Load calls on the result,
-            ' not this parse.
+            ' Set before LoadXml, so the signed data keeps the whitespace its digest covers.
             sgndDoc.PreserveWhitespace = preserveWhitespace
+            sgndDoc.LoadXml(sgndDocStr)
 
             Return sgndDoc
 
