@@ -33,6 +33,17 @@ Public Module TestEnv
         End Get
     End Property
 
+    ''' <summary>The folder holding All.sln.</summary>
+    Public ReadOnly Property RepoRoot() As String
+        Get
+            Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
+            Do Until IO.File.Exists(IO.Path.Combine(dir, "All.sln"))
+                dir = IO.Path.GetDirectoryName(dir.TrimEnd(IO.Path.DirectorySeparatorChar))
+            Loop
+            Return dir
+        End Get
+    End Property
+
     ''' <summary>Points the framework's data helpers at the test database.</summary>
     Public Sub UseTestDatabase()
         CaltaVik.Globals.ConnectionString = ConnectionString

@@ -392,7 +392,7 @@ Public Class FlightTicketController
     End Function
 
     Private Function IsOwnOfficePCC(ByVal pcc As String, ByVal ticketType As TicketEnums.SupportedTickets) As Boolean
-        Dim offtechid As Integer
+        Dim offtechid As Object
 
         Select Case ticketType
             Case TicketEnums.SupportedTickets.Amadeus
