@@ -36,8 +36,12 @@ Public Class ServiceFixture
         IO.File.WriteAllText(IO.Path.Combine(folder, "iagent.cfg"), konfig.ToString())
     End Sub
 
+    ''' <summary>A field of the service; a WithEvents one is read through its property.</summary>
     Public Function Field(ByVal name As String) As Object
-        Return GetType(IserverService.IserverService).GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(Service)
+        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+        Dim p As PropertyInfo = GetType(IserverService.IserverService).GetProperty(name, flags)
+        If p IsNot Nothing Then Return p.GetValue(Service)
+        Return GetType(IserverService.IserverService).GetField(name, flags).GetValue(Service)
     End Function
 
     ''' <summary>Calls a method of the service, as its job timer or the service manager does.</summary>

@@ -36,7 +36,7 @@ Public Module TestEnv
     ''' <summary>The folder holding All.sln.</summary>
     Public ReadOnly Property RepoRoot() As String
         Get
-            Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
+            Dim dir As String = IO.Path.GetDirectoryName(GetType(TestEnv).Assembly.Location)
             Do Until IO.File.Exists(IO.Path.Combine(dir, "All.sln"))
                 dir = IO.Path.GetDirectoryName(dir.TrimEnd(IO.Path.DirectorySeparatorChar))
             Loop

@@ -20,7 +20,7 @@ out=$(mktemp)
 status=0
 for dll in bin/Tests/Tests.dll bin/ReservationInterface.Tests/ReservationInterface.Tests.dll; do
   [ -f "$dll" ] || continue
-  xvfb-run -a mono "$runner" "$dll" -noappdomain -parallel none 2>&1 | tee -a "$out" || status=1
+  xvfb-run -a mono "$runner" "$dll" -noappdomain -parallel none ${TEST_FILTER:-} 2>&1 | tee -a "$out" || status=1
 done
 total=$(grep -oE 'Total: [0-9]+' "$out" | awk '{s+=$2} END {print s+0}')
 failed=$(grep -oE 'Failed: [0-9]+' "$out" | awk '{s+=$2} END {print s+0}')
