@@ -11,6 +11,7 @@ Public Class ServiceTests
     Public Sub StartsUnderTheHostRunsAPushedJobAndStops()
         Dim exeDir As String = IO.Path.Combine(TestEnv.RepoRoot, "bin", "IserverService")
         ServiceFixture.WriteConfig(exeDir)
+        TestEnv.UseTestDatabase()
         Using db As New SqlClient.SqlConnection(TestEnv.ConnectionString)
             db.Open()
             Call New SqlClient.SqlCommand("DELETE FROM istCenterAgent", db).ExecuteNonQuery()
