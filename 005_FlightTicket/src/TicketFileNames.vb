@@ -28,9 +28,8 @@ Public Class TicketFileNames
 
                 'Eltor a mirfile.txt
                 For i = filestringcoll.Count - 1 To 0 Step -1
-                    ' This match only happens when crspath ends with a directory separator,
-                    ' because GetFiles returns full paths.
-                    If filestringcoll(i).ToLower = (crspath & MIRFILENAME).ToLower Then
+                    ' Only the name is compared: Mono joins a crspath ending in "\" and the name with "/".
+                    If System.IO.Path.GetFileName(filestringcoll(i)).ToLower = MIRFILENAME Then
                         filestringcoll.RemoveAt(i)
                     End If
                 Next

@@ -189,13 +189,16 @@ Public Class FlightTicketController
                         ' index 2 that reports the name at index 4 archives files 2 and 3 here
                         ' and file 4 below, and the next iteration starts at 5. When saving
                         ' failed, the index still moves but nothing is archived, so the same
-                        ' files are tried again on the next run.
-                        While (ix < tickets_files.Length) AndAlso tickets_files(ix) <> tparser.filename
+                        ' files are tried again on the next run. Names are compared without
+                        ' their folder (the parser joins the next part's name with "\"); a last
+                        ' name missing from the list leaves ix on the starting file.
+                        Dim lastix As Integer = Array.FindIndex(tickets_files, ix, Function(f) String.Compare(New FileInfo(f).Name, New FileInfo(tparser.filename).Name, True) = 0)
+                        While ix < lastix
                             If backup_enabled Then BackupTicketFile(tickets_files(ix))
                             ix += 1
                         End While
 
-                        If ix < tickets_files.Length And backup_enabled Then BackupTicketFile(tickets_files(ix))
+                        If backup_enabled Then BackupTicketFile(tickets_files(ix))
                         Logger.log("Advancing to file: " & tickets_files(ix), "ImportTickets", EventLogEntryType.Information, True)
 
                     End If 'tparser registered
@@ -245,7 +248,7 @@ Public Class FlightTicketController
                 End If
             End If
 
-            SqlComm = "EXEC istInvoiceFlightTicketSP_Delete " & inv_UniId.ToString & ", " & ft_UniIdOriginal.ToString & ", " & ft_UniIdNew.ToString & ", " & ft_PriceFlightTicket.ToString & ", " & ft_PriceTax.ToString
+            SqlComm = "EXEC istInvoiceFlightTicketSP_Delete " & inv_UniId.ToString & ", " & ft_UniIdOriginal.ToString & ", " & ft_UniIdNew.ToString & ", " & ft_PriceFlightTicket.ToString.Replace(",", ".") & ", " & ft_PriceTax.ToString.Replace(",", ".")
             Logger.log(SqlComm, "InvoiceCorrection", EventLogEntryType.Information, True)
 
             my_sqlc.CommandText = SqlComm
@@ -667,7 +670,7 @@ Public Class FlightTicketController
 
                     SqlComm = "EXEC istFlightTicketTaxSP_Insert " & orig_ft_uniid.ToString & ", "
                     SqlComm = SqlComm & "'" & SqlEscape(actualtax.type) & "', "
-                    SqlComm = SqlComm & actualtax.amount.ToString
+                    SqlComm = SqlComm & actualtax.amount.ToString.Replace(",", ".")
                     my_sqlc.CommandText = SqlComm
                     my_sqlc.ExecuteNonQuery()
 

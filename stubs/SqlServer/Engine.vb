@@ -362,3 +362,40 @@ Public Class TsqlFunction
         End Try
     End Function
 End Class
+
+' NOCASE and like(): case-insensitive for every letter (á = Á), as SQL Server's default collation
+' compares; SQLite's own NOCASE and LIKE fold ASCII letters only.
+<SqliteFunction(Name:="NOCASE", FuncType:=FunctionType.Collation)>
+Public Class NoCaseCollation
+    Inherits SqliteFunction
+
+    Public Overrides Function Compare(param1 As String, param2 As String) As Integer
+        Return String.Compare(param1, param2, StringComparison.OrdinalIgnoreCase)
+    End Function
+End Class
+
+<SqliteFunction(Name:="like", Arguments:=-1, FuncType:=FunctionType.Scalar)>
+Public Class LikeFunction
+    Inherits SqliteFunction
+
+    Public Overrides Function Invoke(args() As Object) As Object
+        If TypeOf args(0) Is DBNull OrElse TypeOf args(1) Is DBNull Then Return DBNull.Value
+        Dim pattern = CStr(args(0)), esc = If(args.Length > 2 AndAlso Not TypeOf args(2) Is DBNull, CStr(args(2)), "")
+        Dim rx As New Text.StringBuilder("^")
+        Dim i = 0
+        Do While i < pattern.Length
+            Dim c = pattern(i)
+            If esc <> "" AndAlso c = esc(0) AndAlso i + 1 < pattern.Length Then
+                i += 1 : rx.Append(Text.RegularExpressions.Regex.Escape(pattern(i)))
+            ElseIf c = "%"c Then
+                rx.Append(".*")
+            ElseIf c = "_"c Then
+                rx.Append(".")
+            Else
+                rx.Append(Text.RegularExpressions.Regex.Escape(c))
+            End If
+            i += 1
+        Loop
+        Return If(Text.RegularExpressions.Regex.IsMatch(Convert.ToString(args(1)), rx.Append("$").ToString(), Text.RegularExpressions.RegexOptions.IgnoreCase Or Text.RegularExpressions.RegexOptions.Singleline Or Text.RegularExpressions.RegexOptions.CultureInvariant), 1, 0)
+    End Function
+End Class

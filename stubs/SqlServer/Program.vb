@@ -30,6 +30,8 @@ Module Program
         Directory.CreateDirectory(DataDir)
         Directory.CreateDirectory(BackupDir)
         SqliteFunction.RegisterFunction(GetType(TsqlFunction))
+        SqliteFunction.RegisterFunction(GetType(NoCaseCollation))
+        SqliteFunction.RegisterFunction(GetType(LikeFunction))
         Dim listener As New TcpListener(IPAddress.Loopback, port)
         listener.Start()
         Console.WriteLine("SQL Server stand-in on 127.0.0.1:" & port & ", data in " & DataDir & ", schema from " & DbDir)
