@@ -24,11 +24,11 @@ INSERT INTO istCenter (center_TechId, center_SysActive, center_Name, center_Shor
     center_InvoiceWithoutInsurance, center_FTRegFeeToPrice, center_FTRegFeeToTAX, center_FTRegFeeSeparate,
     center_InvoiceOppress, center_defaultcurrency_UniId, center_VersionMajor, center_VersionMinor, center_VersionBuild,
     center_Licence, center_ModulesCode)
-VALUES (1, 1, N'Központ', N'Központ', '1011', 'Budapest', N'Fő utca 1.', N'Magyarország', 'kozpont@localhost', '1/1/2024', 1, 1,
+VALUES (1, 1, N'Központ', N'Központ', '1011', 'Budapest', N'Fő utca 1.', N'Magyarország', 'kozpont@iroda.local', '1/1/2024', 1, 1,
     0x6167656E74, 0x736563726574, 'http://127.0.0.1:18080/mitenia/MiteniaService.asmx', 'http://127.0.0.1:18080/arfolyamok.asmx', 0, '', 0, '',
     '', '127.0.0.1', 25, '', '',
-    0, 1, 0, 'atlas@localhost', N'Atlas biztosítások', 'kozpont@localhost',
-    'euromondial@localhost', N'Euromondial biztosítások', 'kozpont@localhost',
+    0, 1, 0, 'atlas@iroda.local', N'Atlas biztosítások', 'kozpont@iroda.local',
+    'euromondial@iroda.local', N'Euromondial biztosítások', 'kozpont@iroda.local',
     0, '', 1, 1,
     0, 0, '', 0, '',
     1, 1, 1, 1,
@@ -63,10 +63,10 @@ GO
 INSERT INTO istOffice (office_TechId, office_SysActive, office_Name, office_PostCode, office_City, office_Address, office_Email,
     office_BCCEmail, office_BCCEmailAsSender, office_PCC, office_AmadeusCode, office_AtlasCode, office_EuromondialCode,
     office_trag_UniId)
-VALUES (1, 1, N'Központi iroda', '1011', 'Budapest', N'Fő utca 1.', 'iroda@localhost', '', 0, '', '', '', '', 1)
+VALUES (1, 1, N'Központi iroda', '1011', 'Budapest', N'Fő utca 1.', 'iroda@iroda.local', '', 0, '', '', '', '', 1)
 GO
 INSERT INTO istUser (user_TechId, user_SysActive, user_Name, user_Code, user_EmailAddress, user_office_TechId)
-VALUES (1, 1, 'Admin', 'AD', 'admin@localhost', 1)
+VALUES (1, 1, 'Admin', 'AD', 'admin@iroda.local', 1)
 GO
 
 -- The centre as a partner (client_TechId 1): tour operator and seller of its own reservations.
@@ -165,5 +165,5 @@ INSERT INTO nutCenter (center_SysActive, center_NALogin, center_NAPassword, cent
 VALUES (1, 0x6167656E74, 0x736563726574, N'Központ', '127.0.0.1', 1, '1/1/2024', '', '', 1, 0, 0)
 GO
 INSERT INTO nutErrorMailSettings (ems_name, ems_Email, ems_Subject, ems_SmtpServer)
-VALUES ('Iserver', 'hiba@localhost', 'Hiba', '127.0.0.1')
+VALUES ('Iserver', 'hiba@iroda.local', 'Hiba', '127.0.0.1')
 GO
