@@ -280,8 +280,8 @@ Public Class Globals
                 Case Else
                     Params = "INSERT INTO istEventLog (eventlog_eventtype_UniId, eventlog_office_TechId, eventlog_user_TechId, eventlog_Form, eventlog_Param1, eventlog_Param2, eventlog_Param3, eventlog_Param4) VALUES (" & _
                     EventTypeId.ToString & "," & _
-                    CType(MainForm, Object).OfficeTechID_Client.ToString & "," & _
-                    CType(MainForm, Object).User_View.TechId.ToString & ",'" & _
+                    OfficeTechID_Client.ToString & "," & _
+                    UserTechIdLogged.ToString & ",'" & _
                     FormName.Replace("'", "''") & "', '" & _
                     Param1.Replace("'", "''") & "','" & _
                     Param2.Replace("'", "''") & "','" & _
@@ -1506,7 +1506,7 @@ Public Class Globals
     End Function
 
     Public Shared Function GetActualUserName() As String
-        Return ExecuteScalar("SELECT user_Name FROM istUser WHERE user_sysactive=1 AND user_TechId=" & MainForm.User_View.TechId.ToString)
+        Return ExecuteScalar("SELECT user_Name FROM istUser WHERE user_sysactive=1 AND user_TechId=" & UserTechIdLogged.ToString)
     End Function
 
     Public Shared Function GetEmailAddressFromAvail(ByVal avail As AvailGrid) As String

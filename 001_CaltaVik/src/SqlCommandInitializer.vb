@@ -375,6 +375,7 @@ Public Class SqlCommandInitializer
         End If
         count += 1
       Next
+      If values.EndsWith(", ") Then values = values.Remove(values.Length() - 2, 2)
 
       .CommandText = SQL_UPDATE
       .CommandText = .CommandText.Replace("@table", Table.TableName)
@@ -408,6 +409,7 @@ Public Class SqlCommandInitializer
         End If
         count += 1
       Next
+      If values.EndsWith(", ") Then values = values.Remove(values.Length() - 2, 2)
 
       DeleteCommand.CommandText = IIf(sysActiveHasParameter, SQL_LOGICAL_DELETE, SQL_DELETE)
       DeleteCommand.CommandText = DeleteCommand.CommandText.Replace("@table", Table.TableName)

@@ -56,7 +56,7 @@ Public Class isfFramework
 
             For Each subdir In subdirs
 
-                dirPathString = subdir.ToString()
+                dirPathString = subdir.Name
                 ' Only folder names made of "v" and a digit and then anything are listed, for
                 ' example "v4.0.30319". Other folders are skipped.
                 reg = New System.Text.RegularExpressions.Regex("^v[0-9].*")

@@ -73,6 +73,11 @@ Partial Class MainForm
     Friend WithEvents ZoomFactor50_Command As C1.Win.C1Command.C1Command
     Friend WithEvents ZoomFactor25_Command As C1.Win.C1Command.C1Command
     Public WithEvents C1CommandDock1 As C1.Win.C1Command.C1CommandDock
+    Friend WithEvents MainMenu As C1.Win.C1Command.C1MainMenu
+    Friend WithEvents Tools_Menu As C1.Win.C1Command.C1CommandMenu
+    Friend WithEvents ErrorMail_Command As C1.Win.C1Command.C1Command
+    Friend WithEvents DBBackup_Command As C1.Win.C1Command.C1Command
+    Friend WithEvents NetCheck_Command As C1.Win.C1Command.C1Command
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
@@ -136,6 +141,11 @@ Partial Class MainForm
         Me.SaveToFileBTN = New C1.Win.C1Command.C1CommandLink
         Me.CloseBTN = New C1.Win.C1Command.C1CommandLink
         Me.C1CommandDock1 = New C1.Win.C1Command.C1CommandDock
+        Me.MainMenu = New C1.Win.C1Command.C1MainMenu
+        Me.Tools_Menu = New C1.Win.C1Command.C1CommandMenu
+        Me.ErrorMail_Command = New C1.Win.C1Command.C1Command
+        Me.DBBackup_Command = New C1.Win.C1Command.C1Command
+        Me.NetCheck_Command = New C1.Win.C1Command.C1Command
         CType(Me._CommandHolder, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.C1CommandDock1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.C1CommandDock1.SuspendLayout()
@@ -205,6 +215,10 @@ Partial Class MainForm
         Me._CommandHolder.Commands.Add(Me.ZoomFactor75_Command)
         Me._CommandHolder.Commands.Add(Me.ZoomFactor50_Command)
         Me._CommandHolder.Commands.Add(Me.ZoomFactor25_Command)
+        Me._CommandHolder.Commands.Add(Me.Tools_Menu)
+        Me._CommandHolder.Commands.Add(Me.ErrorMail_Command)
+        Me._CommandHolder.Commands.Add(Me.DBBackup_Command)
+        Me._CommandHolder.Commands.Add(Me.NetCheck_Command)
         Me._CommandHolder.ImageList = Me._ImageList
         Me._CommandHolder.Owner = Me
         Me._CommandHolder.StateUpdateOnIdle = False
@@ -392,7 +406,7 @@ Partial Class MainForm
         'ZoomFactor75_Command
         '
         Me.ZoomFactor75_Command.Name = "ZoomFactor75_Command"
-        Me.ZoomFactor75_Command.Text = "50%"
+        Me.ZoomFactor75_Command.Text = "75%"
         '
         'ZoomFactor50_MenuItem
         '
@@ -513,12 +527,42 @@ Partial Class MainForm
         Me.C1CommandDock1.Name = "C1CommandDock1"
         Me.C1CommandDock1.Size = New System.Drawing.Size(856, 40)
         '
+        'MainMenu
+        '
+        Me.MainMenu.CommandHolder = Me._CommandHolder
+        Me.MainMenu.CommandLinks.Add(New C1.Win.C1Command.C1CommandLink With {.Command = Me.Tools_Menu})
+        Me.MainMenu.Name = "MainMenu"
+        '
+        'Tools_Menu
+        '
+        Me.Tools_Menu.CommandLinks.Add(New C1.Win.C1Command.C1CommandLink With {.Command = Me.ErrorMail_Command})
+        Me.Tools_Menu.CommandLinks.Add(New C1.Win.C1Command.C1CommandLink With {.Command = Me.DBBackup_Command})
+        Me.Tools_Menu.CommandLinks.Add(New C1.Win.C1Command.C1CommandLink With {.Command = Me.NetCheck_Command})
+        Me.Tools_Menu.Name = "Tools_Menu"
+        Me.Tools_Menu.Text = "Eszközök"
+        '
+        'ErrorMail_Command
+        '
+        Me.ErrorMail_Command.Name = "ErrorMail_Command"
+        Me.ErrorMail_Command.Text = "Hiba e-mail beállítások"
+        '
+        'DBBackup_Command
+        '
+        Me.DBBackup_Command.Name = "DBBackup_Command"
+        Me.DBBackup_Command.Text = "Adatbázis mentés"
+        '
+        'NetCheck_Command
+        '
+        Me.NetCheck_Command.Name = "NetCheck_Command"
+        Me.NetCheck_Command.Text = ".Net Framework ellenőrzés"
+        '
         'MainForm
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.ClientSize = New System.Drawing.Size(856, 510)
         Me.Controls.Add(Me.C1CommandDock1)
+        Me.Controls.Add(Me.MainMenu)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.IsMdiContainer = True
         Me.Name = "MainForm"

@@ -75,6 +75,7 @@ Public Class MainForm
             'Ha nincs elött DataForm
             If IsNothing(Value) Then
                 Navigator_Disabled()
+                _WhichForm = Nothing
                 Exit Property
             End If
             'Ha ugyan azon DataFormal állunk szembe
@@ -263,8 +264,9 @@ Public Class MainForm
         CheckShortCut(Me, e)
     End Sub
 
-    Private Sub MainForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        ' Closing the main window ends the whole application.
+    Private Sub MainForm_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+        ' Closing the main window ends the whole application. Application.Exit runs the Closing
+        ' events again, so it is called once the window is closed.
         Application.Exit()
     End Sub
 
@@ -641,6 +643,27 @@ Public Class MainForm
 
         WhichForm.SetZoomFactor(ZoomFactors.Percent25)
 
+    End Sub
+    ''' <summary>
+    ''' The framework's own screens that no calling form opens: error-mail settings, database
+    ''' backup (both through their controls and FormBirth) and the .NET check dialog.
+    ''' </summary>
+    Private Sub ErrorMail_Command_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles ErrorMail_Command.Click
+        Dim args As New Hashtable
+        args.Add("Cmd", "Show")
+        Call New ErrorMailControl(Me).DoCommand(Me, args)
+    End Sub
+    Private Sub DBBackup_Command_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles DBBackup_Command.Click
+        Dim args As New Hashtable
+        args.Add("Cmd", "Show")
+        Call New DBBackupControl(Me).DoCommand(Me, args)
+    End Sub
+    ''' <summary>
+    ''' isfFramework is a plain dialog, not a DataForm, so FormBirth cannot take it.
+    ''' </summary>
+    Private Sub NetCheck_Command_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles NetCheck_Command.Click
+        Dim frmFramework As New isfFramework(False)
+        frmFramework.ShowDialog(Me)
     End Sub
 #End Region
 

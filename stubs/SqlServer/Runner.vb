@@ -793,6 +793,7 @@ Public Class Runner
         Dim file = Path.Combine(DataDir, dbName.ToLowerInvariant() & ".sqlite")
         If Not IO.File.Exists(file) Then Throw New TsqlError(911, "Database '" & dbName & "' does not exist. Make sure that the name is entered correctly.")
         Dim p = MapPath(target)
+        If Not Path.IsPathRooted(p) Then p = Path.Combine(BackupDir, p)
         Dim dir = Path.GetDirectoryName(p)
         If dir <> "" AndAlso Not Directory.Exists(dir) Then
             Throw New TsqlError(3201, "Cannot open backup device '" & target & "'. Operating system error 3(The system cannot find the path specified.).")

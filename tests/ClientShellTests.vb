@@ -1,0 +1,280 @@
+''' <summary>
+''' The client shell (001): its start's settings, the navigator over a DataForm, the framework's
+''' own screens (error mail, database backup), the session guard, event logging and the command
+''' initializer. The database tests need the SQL stand-in.
+''' </summary>
+Public Class ClientShellTests
+
+    ''' <summary>A DataForm over istCountry, with its code bound to a text box tagged for search.</summary>
+    Private Class CountryForm
+        Inherits DataForm
+        Public ReadOnly Code As New Windows.Forms.TextBox With {.Name = "c_country_Code", .Tag = "INPUT SEARCH"}
+        Private ReadOnly Countries As New DataTable("istCountry")
+        Private ReadOnly Adapter As New SqlClient.SqlDataAdapter
+
+        Public Sub New()
+            MyBase.New(Nothing, Enums.FormTypes.DataFrom)
+            Dim id As DataColumn = Countries.Columns.Add("country_UniId", GetType(Integer))
+            id.AutoIncrement = True : id.AutoIncrementSeed = -1 : id.AutoIncrementStep = -1 : id.Unique = True
+            Countries.Columns.Add("country_SysActive", GetType(Boolean)).DefaultValue = True
+            Countries.Columns.Add("country_Code", GetType(String))
+            Call New DataSet().Tables.Add(Countries) ' the form accepts and rejects changes through the table's DataSet
+            Dim sql As New SqlCommandInitializer(Countries, "country_SysActive = 1")
+            sql.Init()
+            Adapter.SelectCommand = CType(sql.SelectCommand, SqlClient.SqlCommand)
+            Adapter.InsertCommand = CType(sql.InsertCommand, SqlClient.SqlCommand)
+            Adapter.UpdateCommand = CType(sql.UpdateCommand, SqlClient.SqlCommand)
+            Adapter.DeleteCommand = CType(sql.DeleteCommand, SqlClient.SqlCommand)
+            For Each cmd As SqlClient.SqlCommand In New SqlClient.SqlCommand() {Adapter.SelectCommand, Adapter.InsertCommand, Adapter.UpdateCommand, Adapter.DeleteCommand}
+                cmd.Connection = Connection
+            Next
+            ParentView.Table = Countries
+            Controls.Add(Code)
+            Code.DataBindings.Add("Text", ParentView, "country_Code", False, Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)
+        End Sub
+
+        Private Sub Init() Handles MyBase._InitializeDataForm
+            SetParentDataSource(Adapter, "", "")
+            SetNaviButtons(True, True, True, True, True, True)
+        End Sub
+
+        Public Sub Key(ByVal keyData As Windows.Forms.Keys)
+            OnKeyDown(New Windows.Forms.KeyEventArgs(keyData))
+        End Sub
+
+        Public ReadOnly Property CurrentCode() As String
+            Get
+                Return CStr(CType(ParentTableCM.Current, DataRowView)("country_Code"))
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>Closes any modal dialog a test runs into, so the test fails instead of waiting for a click.</summary>
+    Private Class DialogGuard
+        Implements IDisposable
+        Private ReadOnly Closed As New List(Of String)
+        Private WithEvents Clock As New Windows.Forms.Timer With {.Interval = 300}
+
+        Public Sub New()
+            Clock.Start()
+        End Sub
+
+        Private Sub Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Clock.Tick
+            For Each f As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
+                If Not f.Modal Then Continue For
+                Dim text As String = f.Text
+                For Each c As Windows.Forms.Control In f.Controls.Find("MsgL", True).Concat(f.Controls.Find("DetailTB", True))
+                    text &= " " & c.Text
+                Next
+                Closed.Add(text)
+                f.Close()
+            Next
+        End Sub
+
+        Public Sub Check()
+            Windows.Forms.Application.DoEvents()
+            Assert.True(Closed.Count = 0, "dialog shown: " & String.Join(" / ", Closed))
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Clock.Dispose()
+        End Sub
+    End Class
+
+    Private Shared Function Scalar(ByVal sql As String, Optional ByVal p0 As Object = Nothing) As Object
+        Using cn As New SqlClient.SqlConnection(TestEnv.ConnectionString), cmd As New SqlClient.SqlCommand(sql, cn)
+            If p0 IsNot Nothing Then cmd.Parameters.AddWithValue("@p0", p0)
+            cn.Open()
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    Private Shared Function OpenMain() As MainForm
+        TestEnv.UseTestDatabase()
+        CaltaVik.Globals.RunTime = True
+        Dim main As New MainForm
+        main.Show()
+        Return main
+    End Function
+
+    <Fact>
+    Public Sub StartReadsTheSettingsFileIntoGlobals()
+        Dim file As String = IO.Path.GetTempFileName()
+        Dim written As NuSQLConfig = Client.ClientStart.NewSettings()
+        written.SQLHostname = "127.0.0.1" : written.SQLPort = 14330 : written.SQLDatabase = "Iserver"
+        written.SQLLogin = "sa" : written.SQLPassword = "pw" : written.SQLEncryption = False
+        written.SQLPacketSize = 4096 : written.SQLTimeOut = 15 : written.DATimeOut = 90
+        written.MultiForm = 3 : written.OfficeID = 7 : written.autologin_Login = "AD"
+        IO.File.WriteAllText(file, written.ToString())
+        Try
+            Dim read As NuSQLConfig = Client.ClientStart.ReadSettings(file)
+            Assert.Equal("connection timeout=15;packet size=4096;user id=sa;data source=127.0.0.1,14330;persist security info=True;" & _
+                         "initial catalog=Iserver;password=pw;encrypt=False", CaltaVik.Globals.ConnectionString)
+            Assert.Equal(90, CaltaVik.Globals.DataAdapterTimeout)
+            Assert.Equal(7, CaltaVik.Globals.OfficeTechID_Client)
+            Assert.Equal(3, read.MultiForm)
+            Assert.Equal("AD", read.autologin_Login)
+        Finally
+            IO.File.Delete(file)
+            CaltaVik.Globals.DataAdapterTimeout = 0
+            CaltaVik.Globals.OfficeTechID_Client = 0
+            TestEnv.UseTestDatabase()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NavigatorAddsStepsModifiesSearchesDeletesAndClosesADataForm()
+        Using main As MainForm = OpenMain(), guard As New DialogGuard
+            Dim form As New CountryForm
+            main.FormBirth(form, Nothing)
+            Dim before As Integer = form.ParentTableCM.Count
+            For Each code As String In New String() {"X1", "X2"}
+                main.AddNew_Command.PerformClick()
+                form.Code.Text = code
+                main.Ok_Command.PerformClick()
+            Next
+            guard.Check()
+            Assert.Equal(before + 2, form.ParentTableCM.Count)
+            Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM istCountry WHERE country_Code = 'X2' AND country_SysActive = 1")))
+
+            form.Key(Windows.Forms.Keys.Home)
+            Assert.Equal(0, form.ParentTableCM.Position)
+            form.Key(Windows.Forms.Keys.End)
+            Assert.Equal("X2", form.CurrentCode)
+            form.Key(Windows.Forms.Keys.PageUp)
+            Assert.Equal("X1", form.CurrentCode)
+
+            main.Modify_Command.PerformClick()
+            form.Code.Text = "X3"
+            form.Key(Windows.Forms.Keys.Control Or Windows.Forms.Keys.S)
+            Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM istCountry WHERE country_Code = 'X3'")))
+
+            form.Key(Windows.Forms.Keys.Control Or Windows.Forms.Keys.K)
+            form.Code.Text = "X2"
+            main.Ok_Command.PerformClick()
+            guard.Check()
+            Assert.Equal("X2", form.CurrentCode)
+
+            main.Delete_Command.PerformClick()
+            Assert.Equal(0, CInt(Scalar("SELECT country_SysActive FROM istCountry WHERE country_Code = 'X2'")))
+            Assert.Equal(before + 1, form.ParentTableCM.Count)
+
+            form.Key(Windows.Forms.Keys.Escape)
+            guard.Check()
+            Assert.True(form.IsDisposed OrElse Not form.Visible)
+            Assert.Null(main.WhichForm)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ErrorMailSettingsAreSavedAndUsedToMailAnError()
+        Using main As MainForm = OpenMain(), guard As New DialogGuard
+            Dim args As New Hashtable
+            args.Add("Cmd", "Show")
+            Call New ErrorMailControl(main).DoCommand(main, args)
+            Dim view As DataForm = main.WhichForm
+            main.Modify_Command.PerformClick()
+            For Each field As String() In New String()() {New String() {"tbSmtp", "127.0.0.1"}, New String() {"tbName", "iserver@mail.local"}, _
+                                                          New String() {"tbSubject", "Shell"}, New String() {"tbEmail", "errors@mail.local"}}
+                ' Typed as a user does: a field's text reaches its row when the focus leaves it.
+                Dim box As Windows.Forms.Control = view.Controls.Find(field(0), True)(0)
+                box.Focus()
+                box.Text = field(1)
+            Next
+            CType(view.Controls.Find("clbCenters", True)(0), Windows.Forms.CheckedListBox).SetItemChecked(0, True)
+            main.Ok_Command.PerformClick()
+            guard.Check()
+            Assert.Equal("errors@mail.local", Scalar("SELECT ems_Email FROM nutErrorMailSettings"))
+            Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM nutErrorMailCenter WHERE emc_center_UniId = 1")))
+
+            EmailSender.Send(1, "ClientShellTests", New Exception("boom 12"), New SqlClient.SqlConnection(TestEnv.ConnectionString))
+            Dim mail As String = IO.Directory.GetFiles(TestEnv.MailDir, "*.eml").Select(AddressOf IO.File.ReadAllText). _
+                LastOrDefault(Function(m) m.Contains("boom 12"))
+            Assert.NotNull(mail)
+            Assert.Contains("X-Envelope-To: errors@mail.local", mail)
+            Assert.Contains("iserver@mail.local", mail)
+            view.Close()
+            Scalar("DELETE FROM nutErrorMailCenter")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseBackupWritesTheFileLogsItAndStoresItsPath()
+        Using main As MainForm = OpenMain(), guard As New DialogGuard
+            Dim args As New Hashtable
+            args.Add("Cmd", "Show")
+            Call New DBBackupControl(main).DoCommand(main, args)
+            Dim view As AbstractForm = CType(main.WhichForm, AbstractForm)
+            args = New Hashtable
+            args.Add("Cmd", "Backup")
+            args.Add("finalPath", "")
+            view.Control.DoCommand(view, args)
+            Dim path As String = CStr(args("finalPath"))
+            guard.Check()
+            Assert.EndsWith("Iserver.bak", path)
+            Assert.True(IO.File.Exists(path.Replace("\"c, "/"c)), path)
+            Assert.True(CType(view, isfDBBackup).IsFileExists())
+            Assert.True(CInt(Scalar("SELECT COUNT(*) FROM istEventLog WHERE eventlog_eventtype_UniId = 127 AND eventlog_Form = 'isfDBBackup'")) > 0)
+
+            Dim table As DataTable = view.Control.Model.Table
+            Dim row As DataRow = table.NewRow()
+            row("backup_FileName") = path
+            table.Rows.Add(row)
+            args = New Hashtable
+            args.Add("Cmd", "Save")
+            view.Control.DoCommand(view, args)
+            Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM istBackupModel WHERE backup_FileName = @p0", path)))
+            view.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SessionGuardRefusesASecondSessionOfTheUser()
+        TestEnv.UseTestDatabase()
+        Dim first As New SessionControl(New SqlClient.SqlConnection(TestEnv.ConnectionString), 9012)
+        Assert.True(first.AllowToLogin())
+        Try
+            Dim second As New SessionControl(New SqlClient.SqlConnection(TestEnv.ConnectionString), 9012)
+            Assert.False(second.AllowToLogin())
+        Finally
+            first.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WriteToLogStoresTheLoggedInOfficeAndUser()
+        Using main As MainForm = OpenMain()
+            CaltaVik.Globals.MainForm = main
+            CaltaVik.Globals.OfficeTechID_Client = 1
+            CaltaVik.Globals.UserTechIdLogged = 1
+            Try
+                CaltaVik.Globals.WriteToLog(130, "ClientShellTests", "logged", "", "", "", Nothing)
+                Const logged As String = " FROM istEventLog WHERE eventlog_Form = 'ClientShellTests'"
+                Assert.Equal(1, CInt(Scalar("SELECT eventlog_office_TechId" & logged)))
+                Assert.Equal(1, CInt(Scalar("SELECT eventlog_user_TechId" & logged)))
+                Assert.Equal("logged", Scalar("SELECT eventlog_Param1" & logged))
+                Assert.Equal("Admin", CaltaVik.Globals.GetActualUserName())
+            Finally
+                CaltaVik.Globals.MainForm = Nothing
+                CaltaVik.Globals.OfficeTechID_Client = 0
+                CaltaVik.Globals.UserTechIdLogged = 0
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CommandInitializerWritesNoCommaBeforeWhereWhenTheIdColumnIsLast()
+        Dim table As New DataTable("istThing")
+        table.Columns.Add("thing_SysActive", GetType(Boolean))
+        table.Columns.Add("thing_Name", GetType(String))
+        Dim id As DataColumn = table.Columns.Add("thing_UniId", GetType(Integer))
+        id.AutoIncrement = True : id.Unique = True
+        Dim sql As New SqlCommandInitializer(table)
+        sql.Init()
+        Assert.Equal("UPDATE istThing SET thing_SysActive=1, thing_Name=@thing_Name WHERE thing_UniId=@thing_UniId " & vbCrLf & _
+                     "SELECT thing_SysActive, thing_Name, thing_UniId FROM istThing WHERE thing_UniId=@thing_UniId", sql.UpdateCommand.CommandText)
+        Assert.Equal("UPDATE istThing SET thing_SysActive=0 WHERE thing_UniId=@thing_UniId" & vbCrLf & _
+                     "SELECT thing_SysActive, thing_Name, thing_UniId FROM istThing WHERE thing_UniId=@thing_UniId", sql.DeleteCommand.CommandText)
+    End Sub
+
+End Class
