@@ -5,16 +5,9 @@
 ''' </summary>
 Public Class FlightTicketParserTests
 
-    ''' <summary>A file under tests/data: from TEST_ROOT, else from the folder holding All.sln.</summary>
+    ''' <summary>A file under tests/data.</summary>
     Friend Shared Function DataFile(ByVal part As String, ByVal name As String) As String
-        Dim root As String = Environment.GetEnvironmentVariable("TEST_ROOT")
-        If String.IsNullOrEmpty(root) Then
-            root = IO.Path.GetDirectoryName(GetType(FlightTicketParserTests).Assembly.Location)
-            While Not IO.File.Exists(IO.Path.Combine(root, "All.sln"))
-                root = IO.Path.GetDirectoryName(root)
-            End While
-        End If
-        Return IO.Path.Combine(root, "tests", "data", part, name)
+        Return IO.Path.Combine(TestEnv.RepoRoot, "tests", "data", part, name)
     End Function
 
     Private Shared Function ParseUnder(ByVal culture As String, ByVal parser As FlightTicket.Globals.TicketParser) As FlightTicket.Globals.Ticket()

@@ -8,7 +8,7 @@ Public Class ManagerTests
 
     <Fact>
     Public Sub StartCommandStopAndKillReachTheServiceAndShowInTheWindow()
-        Dim root As String = RepoRoot()
+        Dim root As String = TestEnv.RepoRoot
         Dim work As String = IO.Path.Combine(IO.Path.GetTempPath(), "manager-" & Guid.NewGuid().ToString("N"))
         Dim oldLog As String = Environment.GetEnvironmentVariable("MONO_EVENTLOG_TYPE")
         Dim oldDir As String = Environment.CurrentDirectory
@@ -88,15 +88,5 @@ Public Class ManagerTests
         If prop IsNot Nothing Then Return prop.GetValue(form, Nothing)
         If args.Length = 1 Then form.GetType().GetField(name, flags).SetValue(form, args(0))
         Return Nothing
-    End Function
-
-    Private Shared Function RepoRoot() As String
-        Dim dir As String = Environment.GetEnvironmentVariable("TEST_ROOT")
-        If Not String.IsNullOrEmpty(dir) Then Return dir
-        dir = IO.Path.GetDirectoryName(GetType(ManagerTests).Assembly.Location)
-        Do Until IO.File.Exists(IO.Path.Combine(dir, "All.sln"))
-            dir = IO.Path.GetDirectoryName(dir)
-        Loop
-        Return dir
     End Function
 End Class

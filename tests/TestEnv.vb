@@ -33,10 +33,10 @@ Public Module TestEnv
         End Get
     End Property
 
-    ''' <summary>The folder holding All.sln.</summary>
+    ''' <summary>TEST_ROOT, else the folder holding All.sln.</summary>
     Public ReadOnly Property RepoRoot() As String
         Get
-            Dim dir As String = IO.Path.GetDirectoryName(GetType(TestEnv).Assembly.Location)
+            Dim dir As String = Setting("TEST_ROOT", IO.Path.GetDirectoryName(GetType(TestEnv).Assembly.Location))
             Do Until IO.File.Exists(IO.Path.Combine(dir, "All.sln"))
                 dir = IO.Path.GetDirectoryName(dir.TrimEnd(IO.Path.DirectorySeparatorChar))
             Loop
