@@ -10,9 +10,13 @@ Public Class ServiceFixture
     Implements IDisposable
 
     Public ReadOnly Service As IserverService.IserverService
+    Private ReadOnly OldDir As String = Environment.CurrentDirectory
 
     Public Sub New()
-        WriteConfig(IO.Path.GetDirectoryName(GetType(IserverService.IserverService).Assembly.Location))
+        ' The service manager stand-in starts the service in its exe's folder, where the shipped
+        ' settings' relative tool paths resolve.
+        Environment.CurrentDirectory = IO.Path.GetDirectoryName(GetType(IserverService.IserverService).Assembly.Location)
+        WriteConfig(Environment.CurrentDirectory)
         Service = New IserverService.IserverService()
         Invoke("OnStart", New Object() {New String() {}})
         For Each timer As String In New String() {"JobTimer", "UpdateTimer", "MnbTimer", "UploadTimer", "FlightTicketTimer", "InsuranceTimer", "XmlMailTimer", "ColombusTimer", "ControlChannelTimer"}
@@ -30,7 +34,9 @@ Public Class ServiceFixture
         konfig.SQLLogin = sql.UserID
         konfig.SQLPassword = sql.Password
         konfig.SQLEncryption = False
-        konfig.OsqlURL = IO.Path.Combine(TestEnv.RepoRoot, "bin", "sqlcmd", "sqlcmd.exe")
+        Dim shipped As New CaltaVik.iAgentConfig(New CaltaVik.iAgentConfigDS())
+        shipped.FromString(IO.File.ReadAllText(IO.Path.Combine(TestEnv.RepoRoot, "006_IserverService", "src", "iagent.cfg")))
+        konfig.OsqlURL = shipped.OsqlURL
         konfig.DebugMode = True
         konfig.ControlChannel = "127.0.0.1:18081"
         IO.File.WriteAllText(IO.Path.Combine(folder, "iagent.cfg"), konfig.ToString())
@@ -55,5 +61,6 @@ Public Class ServiceFixture
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Invoke("OnStop")
+        Environment.CurrentDirectory = OldDir
     End Sub
 End Class
