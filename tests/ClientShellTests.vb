@@ -50,7 +50,7 @@ Public Class ClientShellTests
     End Class
 
     ''' <summary>Closes any modal dialog a test runs into, so the test fails instead of waiting for a click.</summary>
-    Private Class DialogGuard
+    Friend Class DialogGuard
         Implements IDisposable
         Private ReadOnly Closed As New List(Of String)
         Private WithEvents Clock As New Windows.Forms.Timer With {.Interval = 300}
@@ -71,6 +71,13 @@ Public Class ClientShellTests
             Next
         End Sub
 
+        ''' <summary>The dialogs closed so far, for a test that expects one.</summary>
+        Public ReadOnly Property Shown() As List(Of String)
+            Get
+                Return Closed
+            End Get
+        End Property
+
         Public Sub Check()
             Windows.Forms.Application.DoEvents()
             Assert.True(Closed.Count = 0, "dialog shown: " & String.Join(" / ", Closed))
@@ -88,6 +95,17 @@ Public Class ClientShellTests
             Return cmd.ExecuteScalar()
         End Using
     End Function
+
+    ''' <summary>Runs the body in the client's folder as client.sh leaves it (tests/run.sh runs its setup.sh).</summary>
+    Friend Shared Sub InClientFolder(ByVal body As Action)
+        Dim old As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = IO.Path.Combine(TestEnv.RepoRoot, "bin", "Client")
+        Try
+            body()
+        Finally
+            Environment.CurrentDirectory = old
+        End Try
+    End Sub
 
     Private Shared Function OpenMain() As MainForm
         TestEnv.UseTestDatabase()
@@ -226,6 +244,50 @@ Public Class ClientShellTests
             Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM istBackupModel WHERE backup_FileName = @p0", path)))
             view.Close()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub NetCheckListsTheFrameworkFolderAndTheRegistryAndItsLinkStartsTheBrowser()
+        InClientFolder(Sub()
+                           Assert.True(CaltaVik.Globals.CheckNetVersion(False))
+                           Using form As New isfFramework()
+                               form.Show()
+                               Dim versions As String = form.Controls.Find("VersionsRTB", True)(0).Text
+                               Assert.Contains("v2.0.50727", versions)
+                               Assert.Contains("v2.0 Service Pack 2", versions)
+                               IO.File.Delete("iexplore.log")
+                               GetType(isfFramework).GetMethod("LinkLabel1_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, New Object() {Nothing, Nothing})
+                               For i As Integer = 1 To 100
+                                   If IO.File.Exists("iexplore.log") Then Exit For
+                                   Threading.Thread.Sleep(100)
+                               Next
+                               Assert.Contains("/Framework/2.0/setup.exe", IO.File.ReadAllText("iexplore.log"))
+                           End Using
+                       End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BlankEmailSenderSendsTheMailThroughMailSender()
+        TestEnv.UseTestDatabase()
+        Dim attachment As String = IO.Path.Combine(IO.Path.GetTempPath(), "export18.txt")
+        IO.File.WriteAllText(attachment, "export 18")
+        InClientFolder(Sub()
+                           Using guard As New DialogGuard, form As New BlankEmailSenderForm With {.OfficeTechId = 1, .UserTechId = 1, .ExportPath = attachment}
+                               form.Init()
+                               form.Show()
+                               For Each field As String() In New String()() {New String() {"tbFrom", "office@mail.local"}, New String() {"tbTo", "client@mail.local"}, _
+                                                                             New String() {"tbBcc", "copy@mail.local"}, New String() {"tbSubject", "Blank 18"}}
+                                   form.Controls.Find(field(0), True)(0).Text = field(1)
+                               Next
+                               CType(form.Controls.Find("btSend", True)(0), Windows.Forms.Button).PerformClick()
+                               Assert.Equal(Windows.Forms.DialogResult.Yes, form.DialogResult)
+                           End Using
+                       End Sub)
+        Dim mail As String = IO.Directory.GetFiles(TestEnv.MailDir, "*.eml").Select(AddressOf IO.File.ReadAllText).LastOrDefault(Function(m) m.Contains("Blank 18"))
+        Assert.NotNull(mail)
+        Assert.Contains("X-Envelope-From: office@mail.local", mail)
+        Assert.Contains("X-Envelope-To: client@mail.local, copy@mail.local", mail)
+        Assert.Contains("export18.txt", mail)
     End Sub
 
     <Fact>

@@ -4,6 +4,8 @@ set -u
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 dotnet build All.sln -v q -nologo || { echo "0 passed, 1 failed"; exit 1; }
+bash 001_CaltaVik/client/setup.sh
+export MONO_REGISTRY_PATH=$PWD/bin/Client/registry
 work=$(mktemp -d)
 export TEST_WS_OUT=$work/ws-out TEST_MAIL_DIR=$work/mail TEST_WORK=$work MONO_EVENTLOG_TYPE=local:$work/eventlog
 export TEST_WS_DATA=${TEST_WS_DATA:-$work/ws-data}

@@ -3,7 +3,9 @@
 ' attachmentpath|) in its current folder and starts MailSender.exe, which counts exit code 0 as
 ' sent. This reads the file (and deletes it, as FileParam.ReadParamFile does), and sends the mail
 ' with System.Net.Mail through the SMTP server of MailSender.exe.config's system.net/mailSettings
-' (127.0.0.1:2525, the SMTP stand-in). To and Bcc may hold several addresses separated by ; or ,.
+' (127.0.0.1:25, the SMTP stand-in). To and Bcc may hold several addresses separated by ; or ,.
+' The client starts it by bare name with UseShellExecute off, which Mono does only for an
+' executable file, so the build marks it so.
 '
 ' Start: mono MailSender.exe [maildata file, default maildata.txt]
 Module Program
