@@ -165,5 +165,5 @@ INSERT INTO nutCenter (center_SysActive, center_NALogin, center_NAPassword, cent
 VALUES (1, 0x6167656E74, 0x736563726574, N'Központ', '127.0.0.1', 1, '1/1/2024', '', '', 1, 0, 0)
 GO
 INSERT INTO nutErrorMailSettings (ems_name, ems_Email, ems_Subject, ems_SmtpServer)
-VALUES ('Iserver', 'hiba@iroda.local', 'Hiba', '127.0.0.1')
+VALUES ('iserver@iroda.local', 'hiba@iroda.local', 'Hiba', '127.0.0.1')
 GO

@@ -180,7 +180,7 @@ Public Class ClientShellTests
             form.Key(Windows.Forms.Keys.Escape)
             guard.Check()
             Assert.True(form.IsDisposed OrElse Not form.Visible)
-            Assert.Null(main.WhichForm)
+            Assert.False(main.Navigator.Enabled)
         End Using
     End Sub
 
@@ -214,6 +214,49 @@ Public Class ClientShellTests
             view.Close()
             Scalar("DELETE FROM nutErrorMailCenter")
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub AFailedSaveShowsTheErrorFormWhoseOkMailsTheReport()
+        CaltaVik.Globals.Version = New Version(1, 0)
+        Using main As MainForm = OpenMain(), guard As New DialogGuard
+            Dim args As New Hashtable
+            args.Add("Cmd", "Show")
+            Call New ErrorMailControl(main).DoCommand(main, args)
+            Dim view As DataForm = main.WhichForm
+            main.Modify_Command.PerformClick()
+            Dim subject As Windows.Forms.Control = view.Controls.Find("tbSubject", True)(0)
+            subject.Focus()
+            subject.Text = "Failed save"
+            view.Controls.Find("tbName", True)(0).Focus()
+            Scalar("DROP TABLE nutErrorMailSettings")
+            Try
+                main.Ok_Command.PerformClick()
+            Finally
+                Scalar("CREATE TABLE nutErrorMailSettings (ems_UniId int IDENTITY(1,1) PRIMARY KEY, ems_Email nvarchar(255) NULL, " & _
+                       "ems_name nvarchar(255) NULL, ems_SmtpServer nvarchar(255) NULL, ems_Subject nvarchar(255) NULL)")
+                Scalar("INSERT INTO nutErrorMailSettings (ems_name, ems_Email, ems_Subject, ems_SmtpServer) VALUES ('iserver@iroda.local', 'hiba@iroda.local', 'Hiba', '127.0.0.1')")
+            End Try
+            Windows.Forms.Application.DoEvents()
+            Assert.Contains(guard.Shown, Function(d) d.Contains("Hálózati hiba!") AndAlso d.Contains("nutErrorMailSettings"))
+            Assert.True(main.Visible AndAlso view.Visible AndAlso main.WhichForm Is view)
+            view.Close()
+        End Using
+
+        ' Ok of the error dialog mails the report, for a centre listed in the error-mail settings.
+        Scalar("INSERT INTO nutErrorMailCenter (emc_ems_UniId, emc_center_UniId) SELECT ems_UniId, 1 FROM nutErrorMailSettings")
+        Try
+            Using dialog As New ErrorForm With {.affected_form = "ClientShellTests", .emailmsg = "NuSQL hibajelentés report 19"}
+                dialog.Show()
+                CType(dialog.Controls.Find("OkButton", True)(0), Windows.Forms.Button).PerformClick()
+            End Using
+        Finally
+            Scalar("DELETE FROM nutErrorMailCenter")
+        End Try
+        Dim mail As String = IO.Directory.GetFiles(TestEnv.MailDir, "*.eml").Select(AddressOf IO.File.ReadAllText).LastOrDefault(Function(m) m.Contains("report 19"))
+        Assert.NotNull(mail)
+        Assert.Contains("X-Envelope-To: hiba@iroda.local", mail)
+        Assert.Contains("ClientShellTests" & vbCrLf & "NuSQL", mail)
     End Sub
 
     <Fact>

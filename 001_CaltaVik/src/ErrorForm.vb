@@ -31,8 +31,10 @@ Partial Public Class ErrorForm
     Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
 
         Try
-
-
+            ' The report is mailed with the error-mail settings, only when this centre is listed
+            ' for them (EmailSender.Send); a failure to mail ends in the Catch.
+            Send(CInt(Globals.ExecuteScalar("SELECT center_UniId FROM istCenter WHERE center_SysActive = 1", Nothing, True)), _
+                 affected_form, New Exception(emailmsg), New SqlClient.SqlConnection(Globals.ConnectionString))
         Catch ex As System.Exception
 
             Exit Sub

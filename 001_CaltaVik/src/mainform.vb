@@ -75,7 +75,6 @@ Public Class MainForm
             'Ha nincs elött DataForm
             If IsNothing(Value) Then
                 Navigator_Disabled()
-                _WhichForm = Nothing
                 Exit Property
             End If
             'Ha ugyan azon DataFormal állunk szembe

@@ -39,6 +39,9 @@ Public Class nufErrorMailSettings
         clbCenters.DisplayMember = "center_Name"
         clbCenters.ValueMember = "center_UniId"
         InitCLBitemsCheckStates()
+        ' A failed save clears the centre rows (DataForm.ClearDataSet); the list drops them too,
+        ' as Mono paints a removed row's name with an exception.
+        AddHandler ErrorMailDS.nutCenter.TableCleared, Sub() clbCenters.Items.Clear()
     End Sub
 
     Private Sub nufErrorMailSettings__InitializeDataForm() Handles MyBase._InitializeDataForm
