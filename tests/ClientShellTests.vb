@@ -185,6 +185,27 @@ Public Class ClientShellTests
     End Sub
 
     <Fact>
+    Public Sub ASearchWhoseFirstHitIsTheCurrentRowShowsTheRowAndSavesItUnchanged()
+        Scalar("INSERT INTO istCountry (country_SysActive, country_Code) VALUES (1, 'ZZ20')")
+        Using main As MainForm = OpenMain(), guard As New DialogGuard
+            Dim form As New CountryForm
+            main.FormBirth(form, Nothing)
+            form.Key(Windows.Forms.Keys.End)
+            Assert.Equal("ZZ20", form.CurrentCode)
+            form.Key(Windows.Forms.Keys.Control Or Windows.Forms.Keys.K)
+            form.Code.Text = "ZZ2"
+            main.Ok_Command.PerformClick()
+            guard.Check()
+            Assert.Equal("ZZ20", form.Code.Text)
+            main.Modify_Command.PerformClick()
+            main.Ok_Command.PerformClick()
+            guard.Check()
+            Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM istCountry WHERE country_Code = 'ZZ20'")))
+            form.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ErrorMailSettingsAreSavedAndUsedToMailAnError()
         Using main As MainForm = OpenMain(), guard As New DialogGuard
             Dim args As New Hashtable

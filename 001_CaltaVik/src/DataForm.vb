@@ -370,6 +370,7 @@ Public Class DataForm
                     If _FormState = FormStates.Search Then
                         OpenCloseInput(Me, False, "SEARCH", "CONTROL")
                         ParentTableCM.ResumeBinding()
+                        ParentTableCM.Refresh() ' Mono's ResumeBinding does not push the current row back into the controls
                     Else
                         OpenCloseInput(Me, False, "INPUT", "CONTROL")
                         If Not IsNothing(_AvailGrid) Then
