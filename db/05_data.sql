@@ -167,3 +167,16 @@ GO
 INSERT INTO nutErrorMailSettings (ems_name, ems_Email, ems_Subject, ems_SmtpServer)
 VALUES ('iserver@iroda.local', 'hiba@iroda.local', 'Hiba', '127.0.0.1')
 GO
+
+-- Messages the code reads by id (Globals.GetMessage), loaded per form by Globals.LoadMessages.
+SET IDENTITY_INSERT istMessage ON
+INSERT INTO istMessage (mess_UniId, mess_Form, mess_NameHUN, mess_NameENG, mess_NameGER)
+VALUES (361, 'MiteniaCommForm', N'Kapcsolódás a központi szerverhez...', 'Connecting to the central server...', 'Verbindung zum Zentralserver...')
+INSERT INTO istMessage (mess_UniId, mess_Form, mess_NameHUN, mess_NameENG, mess_NameGER)
+VALUES (362, 'MiteniaCommForm', N'Kijelentkezés a központi szerverről...', 'Logging out of the central server...', 'Abmeldung vom Zentralserver...')
+INSERT INTO istMessage (mess_UniId, mess_Form, mess_NameHUN, mess_NameENG, mess_NameGER)
+VALUES (426, 'isfInsurancePolicy', N'Biztosan visszatéríti a kötvényt?', 'Do you want to refund the policy?', N'Möchten Sie die Police erstatten?')
+INSERT INTO istMessage (mess_UniId, mess_Form, mess_NameHUN, mess_NameENG, mess_NameGER)
+VALUES (427, 'isfInsurancePolicy', N'Visszatérítés', 'Refund', 'Erstattung')
+SET IDENTITY_INSERT istMessage OFF
+GO

@@ -152,7 +152,7 @@ Public Class BusinessClassTests
 
         Using d As New Dialogs(Windows.Forms.DialogResult.Yes)
             Dim copy As Integer = InsurancePolicyPayBackerClass.InsurancePolicyPayBacker(ins, start, "365", 9, "Storno", Connection())
-            Assert.Equal(1, d.Seen.Count)
+            Assert.Equal(New String() {"Visszatérítés: Biztosan visszatéríti a kötvényt?"}, d.Seen)
             Assert.Equal(-5000D, CDec(Sql("SELECT ins_Price FROM istInsurancePolicy WHERE ins_Storno = 1 AND ins_UniId = @p0", copy)))
             Sql("UPDATE istReservation SET res_resstat_UniId = 1 WHERE res_TechId = @p0", tech)
             Assert.Equal(0, InsurancePolicyPayBackerClass.InsurancePolicyPayBacker(ins, start, "365", 9, "Storno", Connection()))
@@ -248,6 +248,8 @@ Public Class BusinessClassTests
             Assert.Equal(1, CInt(sent("trag_UniId")))
             Assert.Equal(CStr(args("ResevationXML")), IO.File.ReadAllText(IO.Path.Combine(TestEnv.WebServiceOut, "reservations", "reservation-" & CInt(sent("res_Number")) & ".xml")))
             comm.Logout()
+            Dim window As Windows.Forms.Form = CType(GetType(MiteniaComm).GetField("MiteniaCommForm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(comm), Windows.Forms.Form)
+            Assert.Equal("Kijelentkezés a központi szerverről...", window.Controls.Find("MessageLabel", True)(0).Text)
             Assert.Equal(1, d.Seen.Count)
             Assert.EndsWith("Center 1 logged out.", d.Seen(0))
         End Using

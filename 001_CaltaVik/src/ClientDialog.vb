@@ -70,8 +70,7 @@ Public Class ClientDialog
     End Sub
 
     Private Sub OKBTN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKBTN.Click
-        DialogResult = DialogResult.OK
-        Close()
+        DialogResult = DialogResult.OK ' closes the modal dialog and keeps the choice for the caller
     End Sub
 
     Private Sub CancelBTN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelBTN.Click

@@ -95,9 +95,9 @@ Public Class PrivatekeyImportPanel
         iBinReader = New System.IO.BinaryReader(iPrvFile)
         ' Files over Integer.MaxValue bytes throw here.
         iFileLength = CInt(iPrvFile.Length)
-        ' VB array bounds are inclusive, so the array has iFileLength + 1 bytes and its last
-        ' byte stays zero.
-        ReDim bPrivatekey(iFileLength)
+        ' VB array bounds are inclusive, so the upper bound iFileLength - 1 gives the file's
+        ' length.
+        ReDim bPrivatekey(iFileLength - 1)
         iBinReader.Read(bPrivatekey, 0, iFileLength)
         iBinReader.Close()
         iPrvFile.Close()

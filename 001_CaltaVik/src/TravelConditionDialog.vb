@@ -49,7 +49,7 @@ Public Class TravelConditionDialog
         DV.Table = DT
         DV.Sort = "travcond_Name ASC"
 
-        lbTravelConditions.DataSource = DV.Table
+        lbTravelConditions.DataSource = DV
         lbTravelConditions.DisplayMember = "travcond_Name"
         lbTravelConditions.ValueMember = "travcond_UniId"
     End Sub

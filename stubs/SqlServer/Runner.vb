@@ -622,7 +622,7 @@ Public Class Runner
             Case "xp_fileexist"
                 Dim p = MapPath(Arg(args, 0))
                 Dim isFile = File.Exists(p), isDir = Directory.Exists(p)
-                Dim parent = Path.GetDirectoryName(p.TrimEnd("/"c))
+                Dim parent = If(p.TrimEnd("/"c) = "", Nothing, Path.GetDirectoryName(p.TrimEnd("/"c))) ' a drive's root has none
                 Dim parentOk = parent Is Nothing OrElse parent = "" OrElse Directory.Exists(parent)
                 If args.Count > 1 AndAlso args(1).IsOutput Then
                     args(1).Value = If(isFile, 1L, 0L) : args(1).Type = int : args(1).Returned = True
