@@ -40,6 +40,8 @@ Public Class ManagerTests
 
             Click(form, "C1Command3") ' File -> Stop Service; the service drops its job on stopping
             Assert.Equal(New String() {"StopPending", "Stopped"}, WaitForState(form, "Stopped"))
+            ' The status bar's icon panel turns to the not-running icon.
+            Assert.Same(form.GetType().GetField("falseIcon", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(form), CType(Member(form, "IconPanel"), Windows.Forms.StatusBarPanel).Icon)
             WaitUntil(Function() jobs.Items.Count = 0)
 
             Click(form, "C1Command2")

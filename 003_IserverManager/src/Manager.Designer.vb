@@ -73,6 +73,7 @@ Partial Class Manager
                 components.Dispose()
             End If
             EventLog1.Dispose() 'Mono's file event log: its watcher must not be left to the finalizer at exit
+            NotifyIcon1.Dispose() 'Mono's NotifyIcon does not join components: its tray window must not be left to the finalizer either
         End If
         MyBase.Dispose(disposing)
     End Sub

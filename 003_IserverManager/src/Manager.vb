@@ -194,6 +194,7 @@ Public Class Manager
                     NotifyIcon1.Icon = pendingIcon
                     NotifyIcon1.Text = "iServer Service Manager - Pending"
                 Case ServiceControllerStatus.Stopped
+                    IconPanel.Icon = falseIcon
                     NotifyIcon1.Icon = stoppedIcon
                     NotifyIcon1.Text = "iServer Service Manager - Stopped"
                     UptimeTimer.Enabled = False
@@ -268,6 +269,7 @@ Public Class Manager
 
     Private Sub Quit_MenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Quit_MenuItem.Click
         EventLog1.Dispose() 'as in Dispose: End runs the finalizers
+        NotifyIcon1.Dispose()
         End
     End Sub
 
