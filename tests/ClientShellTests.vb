@@ -1,7 +1,8 @@
 ''' <summary>
 ''' The client shell (001): its start's settings, the navigator over a DataForm, the framework's
-''' own screens (error mail, database backup), the session guard, event logging and the command
-''' initializer. The database tests need the SQL stand-in.
+''' own screens (error mail, database backup, print dialog), the session guard, event logging
+''' and the command initializer. The database tests need the SQL stand-in, the printing test the
+''' stand-in printer (a CUPS queue).
 ''' </summary>
 Public Class ClientShellTests
 
@@ -66,6 +67,8 @@ Public Class ClientShellTests
                 For Each c As Windows.Forms.Control In f.Controls.Find("MsgL", True).Concat(f.Controls.Find("DetailTB", True))
                     text &= " " & c.Text
                 Next
+                Dim msg As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                If msg IsNot Nothing Then text &= " " & CStr(msg.GetValue(f))
                 Closed.Add(text)
                 f.Close()
             Next
@@ -401,6 +404,49 @@ Public Class ClientShellTests
                      "SELECT thing_SysActive, thing_Name, thing_UniId FROM istThing WHERE thing_UniId=@thing_UniId", sql.UpdateCommand.CommandText)
         Assert.Equal("UPDATE istThing SET thing_SysActive=0 WHERE thing_UniId=@thing_UniId" & vbCrLf & _
                      "SELECT thing_SysActive, thing_Name, thing_UniId FROM istThing WHERE thing_UniId=@thing_UniId", sql.DeleteCommand.CommandText)
+    End Sub
+
+    ''' <summary>Points this thread's CUPS calls at a print server; Nothing points them back at the default one.</summary>
+    <Runtime.InteropServices.DllImport("libcups.so.2")>
+    Private Shared Sub cupsSetServer(ByVal server As String)
+    End Sub
+
+    <Fact>
+    Public Sub PrintDialogHandsThePrinterTrayCopiesAndPagesToTheReport()
+        Dim report As New CrystalDecisions.CrystalReports.Engine.ReportDocument
+        Using dlg As New PrintDialog(report), guard As New DialogGuard
+            dlg.Show()
+            Dim field As Func(Of String, Windows.Forms.Control) = Function(name) dlg.Controls.Find(name, True)(0)
+            ' The stand-in printer of tests/run.sh, the default one, with its default tray chosen.
+            Assert.Contains("FilePrinter", CType(field("PrintersCB"), Windows.Forms.ComboBox).Items.Cast(Of String))
+            Assert.Equal("FilePrinter", field("PrintersCB").Text)
+            Assert.Equal(New Drawing.Printing.PrinterSettings().DefaultPageSettings.PaperSource.SourceName, field("SourcesCB").Text)
+            field("SourcesCB").Text = "Manual Feed"
+            CType(field("Issues"), Windows.Forms.NumericUpDown).Value = 2
+            CType(field("ThisPages"), Windows.Forms.RadioButton).Checked = True
+            field("PageFrom").Text = "2" : field("PageTo").Text = "3"
+            CType(field("OKBTN"), Windows.Forms.Button).PerformClick()
+            guard.Check()
+            Assert.Equal(Windows.Forms.DialogResult.OK, dlg.DialogResult)
+            Assert.Equal(New String() {"printer=FilePrinter;tray=Manual;copies=2;collated=True;pages=2-3"}, report.PrintJobs)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintDialogSaysSoWhenNoPrinterIsInstalled()
+        cupsSetServer("/nonexistent/cups.sock") ' no print server there, so no printer is installed
+        Try
+            Assert.Empty(Drawing.Printing.PrinterSettings.InstalledPrinters)
+            ' Mono keeps the last default printer it saw; a machine with no printer has none.
+            GetType(Drawing.Printing.PrinterSettings).Assembly.GetType("System.Drawing.Printing.PrintingServicesUnix"). _
+                GetField("default_printer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, "")
+            Using dlg As New PrintDialog(New CrystalDecisions.CrystalReports.Engine.ReportDocument), guard As New DialogGuard
+                dlg.Show()
+                Assert.Equal(New String() {"Hiba Nincs nyomtató telepítve! Kérem ellenőrizze!"}, guard.Shown)
+            End Using
+        Finally
+            cupsSetServer(Nothing)
+        End Try
     End Sub
 
 End Class

@@ -13,3 +13,9 @@ key="$MONO_REGISTRY_PATH/LocalMachine/software/microsoft/net framework setup/ndp
 mkdir -p "$key"
 printf '<values>\n<value name="Install" type="int">1</value>\n<value name="SP" type="int">2</value>\n</values>\n' > "$key/values.xml"
 ln -sf ../iexplore/iexplore.exe ../MailSender/MailSender.exe ../MailSender/MailSender.exe.config .
+# The printer, when run as root: a CUPS queue (Debian's cups) that prints to a file, made the default.
+if [ -w /etc/cups/cups-files.conf ]; then
+  grep -qx 'FileDevice Yes' /etc/cups/cups-files.conf || echo 'FileDevice Yes' >> /etc/cups/cups-files.conf
+  [ -S /run/cups/cups.sock ] || /usr/sbin/cupsd
+  lpadmin -p FilePrinter -E -v file:///tmp/FilePrinter.prn -m drv:///sample.drv/generic.ppd && lpadmin -d FilePrinter
+fi

@@ -16,10 +16,10 @@ Public Class PrintDialog
     Private objPrint As New PrinterSettings
     ''' <summary>
     ''' Read from a fresh PrinterSettings before any selection changes objPrint, so these hold the
-    ''' system default printer and tray.
+    ''' system default printer and tray (the tray in Load, as reading it needs an installed printer).
     ''' </summary>
     Private DefaultPrinter As String = objPrint.PrinterName
-    Private DefaultTray As PaperSource = objPrint.DefaultPageSettings.PaperSource
+    Private DefaultTray As PaperSource
 
     Private Sub PrintDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -30,6 +30,7 @@ Public Class PrintDialog
         If PrinterSettings.InstalledPrinters.Count = 0 Then
             MsgBox("Nincs nyomtató telepítve! Kérem ellenőrizze!", MsgBoxStyle.Exclamation, "Hiba")
         Else
+            DefaultTray = objPrint.DefaultPageSettings.PaperSource
             ' Selecting the printer raises SelectedIndexChanged, which refills SourcesCB and picks
             ' its first tray, so the default tray must be set after this line.
             PrintersCB.Text = DefaultPrinter
