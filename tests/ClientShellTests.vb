@@ -99,6 +99,11 @@ Public Class ClientShellTests
         End Using
     End Function
 
+    ''' <summary>The last mail the SMTP stand-in stored that holds the text; Nothing when there is none.</summary>
+    Private Shared Function LastMail(ByVal text As String) As String
+        Return IO.Directory.GetFiles(TestEnv.MailDir, "*.eml").Select(AddressOf IO.File.ReadAllText).LastOrDefault(Function(m) m.Contains(text))
+    End Function
+
     ''' <summary>Runs the body in the client's folder as client.sh leaves it (tests/run.sh runs its setup.sh).</summary>
     Friend Shared Sub InClientFolder(ByVal body As Action)
         Dim old As String = Environment.CurrentDirectory
@@ -230,8 +235,7 @@ Public Class ClientShellTests
             Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM nutErrorMailCenter WHERE emc_center_UniId = 1")))
 
             EmailSender.Send(1, "ClientShellTests", New Exception("boom 12"), New SqlClient.SqlConnection(TestEnv.ConnectionString))
-            Dim mail As String = IO.Directory.GetFiles(TestEnv.MailDir, "*.eml").Select(AddressOf IO.File.ReadAllText). _
-                LastOrDefault(Function(m) m.Contains("boom 12"))
+            Dim mail As String = LastMail("boom 12")
             Assert.NotNull(mail)
             Assert.Contains("X-Envelope-To: errors@mail.local", mail)
             Assert.Contains("iserver@mail.local", mail)
@@ -277,7 +281,7 @@ Public Class ClientShellTests
         Finally
             Scalar("DELETE FROM nutErrorMailCenter")
         End Try
-        Dim mail As String = IO.Directory.GetFiles(TestEnv.MailDir, "*.eml").Select(AddressOf IO.File.ReadAllText).LastOrDefault(Function(m) m.Contains("report 19"))
+        Dim mail As String = LastMail("report 19")
         Assert.NotNull(mail)
         Assert.Contains("X-Envelope-To: hiba@iroda.local", mail)
         Assert.Contains("ClientShellTests" & vbCrLf & "NuSQL", mail)
@@ -350,7 +354,7 @@ Public Class ClientShellTests
                                Assert.Equal(Windows.Forms.DialogResult.Yes, form.DialogResult)
                            End Using
                        End Sub)
-        Dim mail As String = IO.Directory.GetFiles(TestEnv.MailDir, "*.eml").Select(AddressOf IO.File.ReadAllText).LastOrDefault(Function(m) m.Contains("Blank 18"))
+        Dim mail As String = LastMail("Blank 18")
         Assert.NotNull(mail)
         Assert.Contains("X-Envelope-From: office@mail.local", mail)
         Assert.Contains("X-Envelope-To: client@mail.local, copy@mail.local", mail)
