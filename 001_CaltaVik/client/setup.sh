@@ -15,7 +15,11 @@ printf '<values>\n<value name="Install" type="int">1</value>\n<value name="SP" t
 ln -sf ../iexplore/iexplore.exe ../MailSender/MailSender.exe ../MailSender/MailSender.exe.config .
 # The printer, when run as root: a CUPS queue (Debian's cups) that prints to a file, made the default.
 if [ -w /etc/cups/cups-files.conf ]; then
-  grep -qx 'FileDevice Yes' /etc/cups/cups-files.conf || echo 'FileDevice Yes' >> /etc/cups/cups-files.conf
-  [ -S /run/cups/cups.sock ] || /usr/sbin/cupsd
+  running() { LC_ALL=C lpstat -r 2>/dev/null | grep -q 'is running'; }  # the socket may outlive cupsd
+  if ! grep -qx 'FileDevice Yes' /etc/cups/cups-files.conf; then
+    echo 'FileDevice Yes' >> /etc/cups/cups-files.conf
+    running && kill "$(cat /run/cups/cupsd.pid)" && sleep 1  # cupsd reads this file when it starts
+  fi
+  running || /usr/sbin/cupsd
   lpadmin -p FilePrinter -E -v file:///tmp/FilePrinter.prn -m drv:///sample.drv/generic.ppd && lpadmin -d FilePrinter
 fi
