@@ -9,23 +9,6 @@ Public Class BusinessClassTests
         CaltaVik.Globals.Version = New Version(1, 0)
     End Sub
 
-    ''' <summary>Runs one batch with the values bound as @p0, @p1, ...; returns its first value.</summary>
-    Private Shared Function Sql(ByVal text As String, ByVal ParamArray values() As Object) As Object
-        Using conn As New SqlClient.SqlConnection(TestEnv.ConnectionString)
-            Dim cmd As New SqlClient.SqlCommand(text, conn)
-            For i As Integer = 0 To values.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, values(i))
-            Next
-            conn.Open()
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
-    Private Shared Function Insert(ByVal table As String, ByVal columns As String, ByVal ParamArray values() As Object) As Integer
-        Dim names As IEnumerable(Of String) = values.Select(Function(v, i) "@p" & i)
-        Return CInt(Sql("INSERT INTO " & table & " (" & columns & ") VALUES (" & String.Join(", ", names) & "); SELECT CAST(SCOPE_IDENTITY() AS int)", values))
-    End Function
-
     ''' <summary>An active reservation of the centre's partner, with a new res_TechId.</summary>
     Private Shared Function NewReservation(ByVal status As Integer) As Integer
         Dim tech As Integer = CInt(Sql("SELECT ISNULL(MAX(res_TechId), 0) + 1 FROM istReservation"))

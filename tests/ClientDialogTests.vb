@@ -6,16 +6,6 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class ClientDialogTests
 
-    Private Shared Function Sql(ByVal text As String, ByVal ParamArray args() As Object) As Object
-        Using cn As New SqlClient.SqlConnection(TestEnv.ConnectionString), cmd As New SqlClient.SqlCommand(text, cn)
-            For i As Integer = 0 To args.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, args(i))
-            Next
-            cn.Open()
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
     <Fact>
     Public Sub ClientDialogHandsTheChosenClientAndItsReservationDetailToTheCaller()
         TestEnv.UseTestDatabase()

@@ -91,14 +91,6 @@ Public Class ClientShellTests
         End Sub
     End Class
 
-    Private Shared Function Scalar(ByVal sql As String, Optional ByVal p0 As Object = Nothing) As Object
-        Using cn As New SqlClient.SqlConnection(TestEnv.ConnectionString), cmd As New SqlClient.SqlCommand(sql, cn)
-            If p0 IsNot Nothing Then cmd.Parameters.AddWithValue("@p0", p0)
-            cn.Open()
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
     ''' <summary>The last mail the SMTP stand-in stored that holds the text; Nothing when there is none.</summary>
     Private Shared Function LastMail(ByVal text As String) As String
         Return IO.Directory.GetFiles(TestEnv.MailDir, "*.eml").Select(AddressOf IO.File.ReadAllText).LastOrDefault(Function(m) m.Contains(text))
@@ -161,7 +153,7 @@ Public Class ClientShellTests
             Next
             guard.Check()
             Assert.Equal(before + 2, form.ParentTableCM.Count)
-            Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM istCountry WHERE country_Code = 'X2' AND country_SysActive = 1")))
+            Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM istCountry WHERE country_Code = 'X2' AND country_SysActive = 1")))
 
             form.Key(Windows.Forms.Keys.Home)
             Assert.Equal(0, form.ParentTableCM.Position)
@@ -173,7 +165,7 @@ Public Class ClientShellTests
             main.Modify_Command.PerformClick()
             form.Code.Text = "X3"
             form.Key(Windows.Forms.Keys.Control Or Windows.Forms.Keys.S)
-            Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM istCountry WHERE country_Code = 'X3'")))
+            Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM istCountry WHERE country_Code = 'X3'")))
 
             form.Key(Windows.Forms.Keys.Control Or Windows.Forms.Keys.K)
             form.Code.Text = "X2"
@@ -182,7 +174,7 @@ Public Class ClientShellTests
             Assert.Equal("X2", form.CurrentCode)
 
             main.Delete_Command.PerformClick()
-            Assert.Equal(0, CInt(Scalar("SELECT country_SysActive FROM istCountry WHERE country_Code = 'X2'")))
+            Assert.Equal(0, CInt(Sql("SELECT country_SysActive FROM istCountry WHERE country_Code = 'X2'")))
             Assert.Equal(before + 1, form.ParentTableCM.Count)
 
             form.Key(Windows.Forms.Keys.Escape)
@@ -194,7 +186,7 @@ Public Class ClientShellTests
 
     <Fact>
     Public Sub ASearchWhoseFirstHitIsTheCurrentRowShowsTheRowAndSavesItUnchanged()
-        Scalar("INSERT INTO istCountry (country_SysActive, country_Code) VALUES (1, 'ZZ20')")
+        Sql("INSERT INTO istCountry (country_SysActive, country_Code) VALUES (1, 'ZZ20')")
         Using main As MainForm = OpenMain(), guard As New DialogGuard
             Dim form As New CountryForm
             main.FormBirth(form, Nothing)
@@ -208,7 +200,7 @@ Public Class ClientShellTests
             main.Modify_Command.PerformClick()
             main.Ok_Command.PerformClick()
             guard.Check()
-            Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM istCountry WHERE country_Code = 'ZZ20'")))
+            Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM istCountry WHERE country_Code = 'ZZ20'")))
             form.Close()
         End Using
     End Sub
@@ -231,8 +223,8 @@ Public Class ClientShellTests
             CType(view.Controls.Find("clbCenters", True)(0), Windows.Forms.CheckedListBox).SetItemChecked(0, True)
             main.Ok_Command.PerformClick()
             guard.Check()
-            Assert.Equal("errors@mail.local", Scalar("SELECT ems_Email FROM nutErrorMailSettings"))
-            Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM nutErrorMailCenter WHERE emc_center_UniId = 1")))
+            Assert.Equal("errors@mail.local", Sql("SELECT ems_Email FROM nutErrorMailSettings"))
+            Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM nutErrorMailCenter WHERE emc_center_UniId = 1")))
 
             EmailSender.Send(1, "ClientShellTests", New Exception("boom 12"), New SqlClient.SqlConnection(TestEnv.ConnectionString))
             Dim mail As String = LastMail("boom 12")
@@ -240,7 +232,7 @@ Public Class ClientShellTests
             Assert.Contains("X-Envelope-To: errors@mail.local", mail)
             Assert.Contains("iserver@mail.local", mail)
             view.Close()
-            Scalar("DELETE FROM nutErrorMailCenter")
+            Sql("DELETE FROM nutErrorMailCenter")
         End Using
     End Sub
 
@@ -257,13 +249,13 @@ Public Class ClientShellTests
             subject.Focus()
             subject.Text = "Failed save"
             view.Controls.Find("tbName", True)(0).Focus()
-            Scalar("DROP TABLE nutErrorMailSettings")
+            Sql("DROP TABLE nutErrorMailSettings")
             Try
                 main.Ok_Command.PerformClick()
             Finally
-                Scalar("CREATE TABLE nutErrorMailSettings (ems_UniId int IDENTITY(1,1) PRIMARY KEY, ems_Email nvarchar(255) NULL, " & _
+                Sql("CREATE TABLE nutErrorMailSettings (ems_UniId int IDENTITY(1,1) PRIMARY KEY, ems_Email nvarchar(255) NULL, " & _
                        "ems_name nvarchar(255) NULL, ems_SmtpServer nvarchar(255) NULL, ems_Subject nvarchar(255) NULL)")
-                Scalar("INSERT INTO nutErrorMailSettings (ems_name, ems_Email, ems_Subject, ems_SmtpServer) VALUES ('iserver@iroda.local', 'hiba@iroda.local', 'Hiba', '127.0.0.1')")
+                Sql("INSERT INTO nutErrorMailSettings (ems_name, ems_Email, ems_Subject, ems_SmtpServer) VALUES ('iserver@iroda.local', 'hiba@iroda.local', 'Hiba', '127.0.0.1')")
             End Try
             Windows.Forms.Application.DoEvents()
             Assert.Contains(guard.Shown, Function(d) d.Contains("Hálózati hiba!") AndAlso d.Contains("nutErrorMailSettings"))
@@ -272,14 +264,14 @@ Public Class ClientShellTests
         End Using
 
         ' Ok of the error dialog mails the report, for a centre listed in the error-mail settings.
-        Scalar("INSERT INTO nutErrorMailCenter (emc_ems_UniId, emc_center_UniId) SELECT ems_UniId, 1 FROM nutErrorMailSettings")
+        Sql("INSERT INTO nutErrorMailCenter (emc_ems_UniId, emc_center_UniId) SELECT ems_UniId, 1 FROM nutErrorMailSettings")
         Try
             Using dialog As New ErrorForm With {.affected_form = "ClientShellTests", .emailmsg = "NuSQL hibajelentés report 19"}
                 dialog.Show()
                 CType(dialog.Controls.Find("OkButton", True)(0), Windows.Forms.Button).PerformClick()
             End Using
         Finally
-            Scalar("DELETE FROM nutErrorMailCenter")
+            Sql("DELETE FROM nutErrorMailCenter")
         End Try
         Dim mail As String = LastMail("report 19")
         Assert.NotNull(mail)
@@ -303,7 +295,7 @@ Public Class ClientShellTests
             Assert.EndsWith("Iserver.bak", path)
             Assert.True(IO.File.Exists(path.Replace("\"c, "/"c)), path)
             Assert.True(CType(view, isfDBBackup).IsFileExists())
-            Assert.True(CInt(Scalar("SELECT COUNT(*) FROM istEventLog WHERE eventlog_eventtype_UniId = 127 AND eventlog_Form = 'isfDBBackup'")) > 0)
+            Assert.True(CInt(Sql("SELECT COUNT(*) FROM istEventLog WHERE eventlog_eventtype_UniId = 127 AND eventlog_Form = 'isfDBBackup'")) > 0)
 
             Dim table As DataTable = view.Control.Model.Table
             Dim row As DataRow = table.NewRow()
@@ -312,7 +304,7 @@ Public Class ClientShellTests
             args = New Hashtable
             args.Add("Cmd", "Save")
             view.Control.DoCommand(view, args)
-            Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM istBackupModel WHERE backup_FileName = @p0", path)))
+            Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM istBackupModel WHERE backup_FileName = @p0", path)))
             view.Close()
         End Using
     End Sub
@@ -383,9 +375,9 @@ Public Class ClientShellTests
             Try
                 CaltaVik.Globals.WriteToLog(130, "ClientShellTests", "logged", "", "", "", Nothing)
                 Const logged As String = " FROM istEventLog WHERE eventlog_Form = 'ClientShellTests'"
-                Assert.Equal(1, CInt(Scalar("SELECT eventlog_office_TechId" & logged)))
-                Assert.Equal(1, CInt(Scalar("SELECT eventlog_user_TechId" & logged)))
-                Assert.Equal("logged", Scalar("SELECT eventlog_Param1" & logged))
+                Assert.Equal(1, CInt(Sql("SELECT eventlog_office_TechId" & logged)))
+                Assert.Equal(1, CInt(Sql("SELECT eventlog_user_TechId" & logged)))
+                Assert.Equal("logged", Sql("SELECT eventlog_Param1" & logged))
                 Assert.Equal("Admin", CaltaVik.Globals.GetActualUserName())
             Finally
                 CaltaVik.Globals.MainForm = Nothing

@@ -10,17 +10,6 @@ Public Class FlightTicketImportTests
 
     Private ReadOnly Crs As String = IO.Path.Combine(IO.Path.GetTempPath(), "crs-" & Guid.NewGuid().ToString("N"))
 
-    Private Shared Function Sql(ByVal text As String, ByVal ParamArray values() As Object) As Object
-        Using conn As New SqlClient.SqlConnection(TestEnv.ConnectionString)
-            Dim cmd As New SqlClient.SqlCommand(text, conn)
-            For i As Integer = 0 To values.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, values(i))
-            Next
-            conn.Open()
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
     Private Shared Function Rows(ByVal text As String, ByVal value As Object) As DataRow()
         Dim table As New DataTable
         Using da As New SqlClient.SqlDataAdapter(text, TestEnv.ConnectionString)

@@ -7,9 +7,9 @@ Public Class MiteniaJobTests
 
     <Fact>
     Public Sub TrunkDownloadInsertsUpdatesDeactivatesAndDeletesRows()
-        Dim hr As Integer = Scalar("INSERT INTO istCountry (country_SysActive, country_Code) VALUES (1, 'HR') SELECT SCOPE_IDENTITY()")
-        Dim sir As Integer = Scalar("INSERT INTO istMister (mist_SysActive, mist_Name) VALUES (1, 'SIR') SELECT SCOPE_IDENTITY()")
-        Dim lord As Integer = Scalar("INSERT INTO istMister (mist_SysActive, mist_Name) VALUES (1, 'LORD') SELECT SCOPE_IDENTITY()")
+        Dim hr As Integer = Sql("INSERT INTO istCountry (country_SysActive, country_Code) VALUES (1, 'HR') SELECT SCOPE_IDENTITY()")
+        Dim sir As Integer = Sql("INSERT INTO istMister (mist_SysActive, mist_Name) VALUES (1, 'SIR') SELECT SCOPE_IDENTITY()")
+        Dim lord As Integer = Sql("INSERT INTO istMister (mist_SysActive, mist_Name) VALUES (1, 'LORD') SELECT SCOPE_IDENTITY()")
         WriteData("SyncDS", Table("SyncTable", "synctable_Name:String synctable_Prefix:String synctable_Delete:Byte", _
             New Object() {"Country", "country", 0}, New Object() {"Mister", "mist", 1}))
         WriteData("nutCountry", Table("nutCountry", "country_UniId:Int32 country_SysActive:Boolean country_Code:String country_ts:DateTime", _
@@ -19,11 +19,11 @@ Public Class MiteniaJobTests
         Using fixture As New ServiceFixture()
             Assert.True(Mitenia(fixture).SyncAllTrunkTables(""))
         End Using
-        Assert.False(CBool(Scalar("SELECT country_SysActive FROM istCountry WHERE country_UniId = " & hr)))
-        Assert.Equal("AT", CStr(Scalar("SELECT country_Code FROM istCountry WHERE country_UniId = 1000")))
-        Assert.Equal("SIR.", CStr(Scalar("SELECT mist_Name FROM istMister WHERE mist_UniId = " & sir)))
-        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM istMister WHERE mist_UniId = " & lord)))
-        Assert.Equal("DR", CStr(Scalar("SELECT mist_Name FROM istMister WHERE mist_UniId = 1000")))
+        Assert.False(CBool(Sql("SELECT country_SysActive FROM istCountry WHERE country_UniId = " & hr)))
+        Assert.Equal("AT", CStr(Sql("SELECT country_Code FROM istCountry WHERE country_UniId = 1000")))
+        Assert.Equal("SIR.", CStr(Sql("SELECT mist_Name FROM istMister WHERE mist_UniId = " & sir)))
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM istMister WHERE mist_UniId = " & lord)))
+        Assert.Equal("DR", CStr(Sql("SELECT mist_Name FROM istMister WHERE mist_UniId = 1000")))
         Assert.Contains(Calls(), Function(l) l.Contains("SyncTableEnd" & vbTab & "1" & vbTab & "nutMister" & vbTab & "True" & vbTab & "3"))
     End Sub
 
@@ -44,7 +44,7 @@ Public Class MiteniaJobTests
         Using fixture As New ServiceFixture()
             Assert.True(Mitenia(fixture).GetObjAvail())
         End Using
-        Assert.Equal("istClient", CStr(Scalar("SELECT avail_ForeignTable FROM objAvail WHERE avail_Value = '+36 1 555 0101'")))
+        Assert.Equal("istClient", CStr(Sql("SELECT avail_ForeignTable FROM objAvail WHERE avail_Value = '+36 1 555 0101'")))
         Assert.Contains(Calls(), Function(l) l.Contains("SyncTableEnd" & vbTab & "1" & vbTab & "objAvail" & vbTab & "True" & vbTab & "1"))
     End Sub
 
@@ -57,7 +57,7 @@ Public Class MiteniaJobTests
         IO.File.Copy(IO.Path.Combine(TestEnv.RepoRoot, "bin", "iexplore", "iexplore.exe"), IO.Path.Combine(DataDir, "updates", "IserverSetup.exe"), True)
         Environment.SetEnvironmentVariable("IEXPLORE_LOG_DIR", updDir)
         IO.File.WriteAllText(IO.Path.Combine(DataDir, "updates", "client-2.0.rar"), "client 2.0")
-        Exec("UPDATE istCenter SET center_UpdateDir = @p0", updDir)
+        Sql("UPDATE istCenter SET center_UpdateDir = @p0", updDir)
         ' One update: the agent's setup, a client package and an SQL script; the hashes empty for the
         ' stand-in to fill in with the files' SHA1.
         Dim update As Func(Of Boolean, Object, DataTable) = Function(active, agentHash) Table("nutUpdate", "update_UniId:Int32 update_SysActive:Boolean update_Desc:String update_AgentVersion:String update_AgentURL:String update_AgentHash:Byte[] update_ProgramVersion:String update_ProgramURL:String update_ProgramHash:Byte[] update_SQLscript:String update_SQLdone:Boolean update_ReleaseDate:DateTime", _
@@ -67,24 +67,24 @@ Public Class MiteniaJobTests
             Dim agentFile As String = IO.Path.Combine(CStr(fixture.Field("ExecutingPath")), "IserverSetup.exe")
             Try
                 WriteData("nutUpdate", update(True, DBNull.Value))
-                Exec("UPDATE istSessionSettings SET sessionsettings_DenyUpdate = 1")
+                Sql("UPDATE istSessionSettings SET sessionsettings_DenyUpdate = 1")
                 Assert.False(agent.GetUpdates())
-                Exec("UPDATE istSessionSettings SET sessionsettings_DenyUpdate = 0")
+                Sql("UPDATE istSessionSettings SET sessionsettings_DenyUpdate = 0")
                 WriteData("nutUpdate", update(True, New Byte(19) {}))
                 Assert.False(agent.GetUpdates())
                 Assert.False(IO.File.Exists(agentFile))
-                Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM istUpdate WHERE update_UniId = 500")))
+                Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM istUpdate WHERE update_UniId = 500")))
 
                 WriteData("nutUpdate", update(True, DBNull.Value))
                 Assert.True(agent.GetUpdates())
                 Assert.True(IO.File.Exists(agentFile))
                 Assert.Equal("client 2.0", IO.File.ReadAllText(IO.Path.Combine(updDir, "client-2.0.rar")))
-                Assert.Equal("2.0.0.0", CStr(Scalar("SELECT update_AgentVersion FROM istUpdate WHERE update_UniId = 500")))
+                Assert.Equal("2.0.0.0", CStr(Sql("SELECT update_AgentVersion FROM istUpdate WHERE update_UniId = 500")))
 
                 fixture.Invoke("JobTimer_Elapsed", Nothing, Nothing)
                 CType(fixture.Field("JobTimer"), Timers.Timer).Enabled = False
-                Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM istLanguage WHERE lang_Name = N'Español'")))
-                Assert.True(CBool(Scalar("SELECT update_SQLdone FROM istUpdate WHERE update_UniId = 500")))
+                Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM istLanguage WHERE lang_Name = N'Español'")))
+                Assert.True(CBool(Sql("SELECT update_SQLdone FROM istUpdate WHERE update_UniId = 500")))
                 For i As Integer = 1 To 100
                     If IO.File.Exists(IO.Path.Combine(updDir, "iexplore.log")) Then Exit For
                     Threading.Thread.Sleep(100)
@@ -94,11 +94,11 @@ Public Class MiteniaJobTests
                 WriteData("nutUpdate", update(False, DBNull.Value))
                 Assert.True(agent.GetUpdates())
                 Assert.False(IO.File.Exists(IO.Path.Combine(updDir, "client-2.0.rar")))
-                Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM istUpdate WHERE update_UniId = 500")))
+                Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM istUpdate WHERE update_UniId = 500")))
             Finally
                 IO.File.Delete(agentFile)
                 Environment.SetEnvironmentVariable("IEXPLORE_LOG_DIR", Nothing)
-                Exec("UPDATE istCenter SET center_UpdateDir = ''")
+                Sql("UPDATE istCenter SET center_UpdateDir = ''")
             End Try
         End Using
         Assert.Contains(Calls(), Function(l) l.Contains("LogEvent" & vbTab & "1" & vbTab & "131"))
@@ -125,18 +125,18 @@ Public Class MiteniaJobTests
                 Assert.Equal(New String() {"UpdateTimer:", "TrunkDataDownload:", "UpdateDownload:", "MergeRecords:objAvail", "TableUpload:", "LastAgentCycleUpdate:", "SyncCenterConfig:"}, TakeJobs(fixture))
             End Using
         Finally
-            Exec("UPDATE istCenterConfig SET centerconf_CycleUpdate = 0, centerconf_CycleTimer = 300")
+            Sql("UPDATE istCenterConfig SET centerconf_CycleUpdate = 0, centerconf_CycleTimer = 300")
         End Try
     End Sub
 
     <Fact>
     Public Sub TableUploadSendsTheChangedRowsAndRecordsTheSuccess()
-        Dim stat As Integer = Scalar("INSERT INTO istXmlMailboxStatus (xmlmailstat_SysActive, xmlmailstat_xmlmail_UniId, xmlmailstat_Status) VALUES (1, 77, 2) SELECT SCOPE_IDENTITY()")
+        Dim stat As Integer = Sql("INSERT INTO istXmlMailboxStatus (xmlmailstat_SysActive, xmlmailstat_xmlmail_UniId, xmlmailstat_Status) VALUES (1, 77, 2) SELECT SCOPE_IDENTITY()")
         WriteData("SyncDS", Table("AllowedUploadTable", "utable_Name:String utable_Prefix:String utable_Select:String utable_B2B2C:Boolean", _
             New Object() {"XmlMailboxStatus", "xmlmailstat", "xmlmailstat_UniId, xmlmailstat_SysActive, xmlmailstat_xmlmail_UniId, xmlmailstat_Status", False}))
         Using fixture As New ServiceFixture()
             Assert.True(Mitenia(fixture).UploadAllAllowedTable())
-            Assert.True(CBool(Scalar("SELECT misync_LastResult FROM istMiteniaSynchronize WHERE misync_Table = 'istXmlMailboxStatus'")))
+            Assert.True(CBool(Sql("SELECT misync_LastResult FROM istMiteniaSynchronize WHERE misync_Table = 'istXmlMailboxStatus'")))
             ' Nothing changed since the last successful upload, so nothing is sent again.
             Assert.True(Mitenia(fixture).UploadAllAllowedTable())
         End Using
@@ -179,11 +179,11 @@ Public Class MiteniaJobTests
     <Fact>
     Public Sub AgentLastRunIsRecorded()
         Using fixture As New ServiceFixture()
-            Exec("DELETE FROM istCenterAgent")
+            Sql("DELETE FROM istCenterAgent")
             Assert.True(fixture.Invoke("UpdateAgantLastRun"))
             Assert.True(fixture.Invoke("UpdateAgantLastRun"))
         End Using
-        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM istCenterAgent WHERE centerAgent_LastagentCycle > DATEADD(minute, -1, GETDATE())")))
+        Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM istCenterAgent WHERE centerAgent_LastagentCycle > DATEADD(minute, -1, GETDATE())")))
     End Sub
 
     ' The data folder of the web-service stand-in.
@@ -234,19 +234,5 @@ Public Class MiteniaJobTests
     Private Shared Function LogEntries() As IEnumerable(Of String)
         Return New EventLog("IserverLog").Entries.Cast(Of EventLogEntry)().Select(Function(e) e.Message)
     End Function
-
-    Private Shared Function Scalar(ByVal sql As String, ByVal ParamArray args() As Object) As Object
-        Using conn As New SqlClient.SqlConnection(TestEnv.ConnectionString), cmd As New SqlClient.SqlCommand(sql, conn)
-            For i As Integer = 0 To args.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, args(i))
-            Next
-            conn.Open()
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
-    Private Shared Sub Exec(ByVal sql As String, ByVal ParamArray args() As Object)
-        Scalar(sql, args)
-    End Sub
 
 End Class

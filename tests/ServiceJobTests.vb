@@ -5,23 +5,6 @@
 ''' </summary>
 Public Class ServiceJobTests
 
-    ''' <summary>Runs one batch with the values bound as @p0, @p1, ...; returns its first value.</summary>
-    Private Shared Function Sql(ByVal text As String, ByVal ParamArray values() As Object) As Object
-        Using conn As New SqlClient.SqlConnection(TestEnv.ConnectionString)
-            Dim cmd As New SqlClient.SqlCommand(text, conn)
-            For i As Integer = 0 To values.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, values(i))
-            Next
-            conn.Open()
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
-    Private Shared Function Insert(ByVal table As String, ByVal columns As String, ByVal ParamArray values() As Object) As Integer
-        Dim names As IEnumerable(Of String) = values.Select(Function(v, i) "@p" & i)
-        Return CInt(Sql("INSERT INTO " & table & " (" & columns & ") VALUES (" & String.Join(", ", names) & "); SELECT CAST(SCOPE_IDENTITY() AS int)", values))
-    End Function
-
     Private Shared Function LogCount(ByVal start As String) As Integer
         Return New EventLog("IserverLog").Entries.Cast(Of EventLogEntry)().Count(Function(e) e.Message.StartsWith(start))
     End Function

@@ -44,6 +44,24 @@ Public Module TestEnv
         End Get
     End Property
 
+    ''' <summary>Runs one batch with the values bound as @p0, @p1, ...; returns its first value.</summary>
+    Public Function Sql(ByVal text As String, ByVal ParamArray values() As Object) As Object
+        Using conn As New SqlClient.SqlConnection(ConnectionString)
+            Dim cmd As New SqlClient.SqlCommand(text, conn)
+            For i As Integer = 0 To values.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, values(i))
+            Next
+            conn.Open()
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    ''' <summary>Inserts one row with the values bound as @p0, @p1, ...; returns its identity.</summary>
+    Public Function Insert(ByVal table As String, ByVal columns As String, ByVal ParamArray values() As Object) As Integer
+        Dim names As IEnumerable(Of String) = values.Select(Function(v, i) "@p" & i)
+        Return CInt(Sql("INSERT INTO " & table & " (" & columns & ") VALUES (" & String.Join(", ", names) & "); SELECT CAST(SCOPE_IDENTITY() AS int)", values))
+    End Function
+
     ''' <summary>Points the framework's data helpers at the test database.</summary>
     Public Sub UseTestDatabase()
         CaltaVik.Globals.ConnectionString = ConnectionString

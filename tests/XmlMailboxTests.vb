@@ -9,8 +9,8 @@ Public Class XmlMailboxFixture
     Public ProgServ, ServPrice, RoomType As Integer
 
     Public Sub New()
-        If CInt(XmlMailboxTests.Scalar("SELECT COUNT(*) FROM istServiceRule WHERE servrule_UniId = @v0", 1)) = 0 Then
-            XmlMailboxTests.Scalar("SET IDENTITY_INSERT istServiceRule ON; INSERT INTO istServiceRule (servrule_UniId, servrule_Name) VALUES (@v0, @v1); SET IDENTITY_INSERT istServiceRule OFF", 1, "Szállás")
+        If CInt(Sql("SELECT COUNT(*) FROM istServiceRule WHERE servrule_UniId = @p0", 1)) = 0 Then
+            Sql("SET IDENTITY_INSERT istServiceRule ON; INSERT INTO istServiceRule (servrule_UniId, servrule_Name) VALUES (@p0, @p1); SET IDENTITY_INSERT istServiceRule OFF", 1, "Szállás")
         End If
         Dim catalog As Integer = Insert("istCatalog", "catalog_Code", "PF")
         Dim prog As Integer = Insert("istProgram", "prog_SysActive, prog_catalog_UniId, prog_Code, prog_Name", True, catalog, "PF25", "Postafiok program")
@@ -27,14 +27,9 @@ Public Class XmlMailboxFixture
             ProgServ, 1, unit, RoomType, 30000D, 0D, 0D, 25000D, 1, 1, False, 0)
         ' Individual reservations are imported in the name of this user, whose office's agency allows it.
         Insert("istUser", "user_TechId, user_SysActive, user_Name, user_EmailAddress, user_office_TechId", 9651, True, "Postafiok", "postafiok@agency.example", 1)
-        XmlMailboxTests.Scalar("UPDATE istCenter SET center_ImportUser_TechId = @v0, center_Default_realserv_TechId = @v1, center_trag_UniId = @v2, center_user_TechId_B2C = @v3 WHERE center_SysActive = 1", 9651, 1, 1, 1)
+        Sql("UPDATE istCenter SET center_ImportUser_TechId = @p0, center_Default_realserv_TechId = @p1, center_trag_UniId = @p2, center_user_TechId_B2C = @p3 WHERE center_SysActive = 1", 9651, 1, 1, 1)
     End Sub
 
-    ''' <summary>Inserts one row with the values bound as @v0, @v1 ...; returns its identity.</summary>
-    Private Shared Function Insert(ByVal table As String, ByVal columns As String, ByVal ParamArray values() As Object) As Integer
-        Dim names As IEnumerable(Of String) = values.Select(Function(v, i) "@v" & i)
-        Return CInt(XmlMailboxTests.Scalar("INSERT INTO " & table & " (" & columns & ") VALUES (" & String.Join(", ", names) & "); SELECT SCOPE_IDENTITY()", values))
-    End Function
 End Class
 
 ''' <summary>
@@ -51,38 +46,26 @@ Public Class XmlMailboxTests
         Me.fixture = fixture
     End Sub
 
-    ''' <summary>Runs sql with the values as @v0, @v1 ...; returns the first column of the first row.</summary>
-    Friend Shared Function Scalar(ByVal sql As String, ByVal ParamArray values() As Object) As Object
-        Using conn As New SqlClient.SqlConnection(TestEnv.ConnectionString)
-            Dim cmd As New SqlClient.SqlCommand(sql, conn)
-            For i As Integer = 0 To values.Length - 1
-                cmd.Parameters.AddWithValue("@v" & i, values(i))
-            Next
-            conn.Open()
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
     Private Shared Function Xml(ByVal name As String) As String
         Return IO.File.ReadAllText(FlightTicketParserTests.DataFile("xmlmailbox", name))
     End Function
 
     ''' <summary>Puts a message into the mailbox; returns its xmlmail_UniId.</summary>
     Private Shared Function Post(ByVal typeCode As Integer, ByVal data As String) As Integer
-        Return CInt(Scalar("INSERT INTO istXmlMailbox (xmlmail_TypeCode, xmlmail_XmlData) VALUES (@v0, @v1); SELECT SCOPE_IDENTITY()", typeCode, data))
+        Return CInt(Sql("INSERT INTO istXmlMailbox (xmlmail_TypeCode, xmlmail_XmlData) VALUES (@p0, @p1); SELECT SCOPE_IDENTITY()", typeCode, data))
     End Function
 
     Private Shared Function Status(ByVal mail As Integer) As Integer
-        Return CInt(Scalar("SELECT xmlmailstat_Status FROM istXmlMailboxStatus WHERE xmlmailstat_xmlmail_UniId = @v0", mail))
+        Return CInt(Sql("SELECT xmlmailstat_Status FROM istXmlMailboxStatus WHERE xmlmailstat_xmlmail_UniId = @p0", mail))
     End Function
 
     ''' <summary>res_TechId of the active reservation of the client, or Nothing.</summary>
     Private Shared Function Reservation(ByVal client As String) As Object
-        Return Scalar("SELECT res_TechId FROM istReservation WHERE res_SysActive = 1 AND res_ClientName = @v0", client)
+        Return Sql("SELECT res_TechId FROM istReservation WHERE res_SysActive = 1 AND res_ClientName = @p0", client)
     End Function
 
     Private Shared Function Count(ByVal table As String, ByVal column As String, ByVal id As Object) As Integer
-        Return CInt(Scalar("SELECT COUNT(*) FROM " & table & " WHERE " & column & " = @v0", id))
+        Return CInt(Sql("SELECT COUNT(*) FROM " & table & " WHERE " & column & " = @p0", id))
     End Function
 
     <Fact>
@@ -93,10 +76,10 @@ Public Class XmlMailboxTests
 
         Assert.Equal(CInt(Enums.XmlMailboxStatus.Success), Status(mail))
         Assert.Equal(CInt(Enums.XmlMailboxStatus.Ignored), Status(notLcc))
-        Assert.Null(Scalar("SELECT fp_UniId FROM istFapadTicket WHERE fp_RecordLocator = @v0", "MBXNB2"))
-        Dim fp As Object = Scalar("SELECT fp_UniId FROM istFapadTicket WHERE fp_RecordLocator = @v0", "MBXNB1")
-        Assert.Equal("FR", Scalar("SELECT fp_LCC FROM istFapadTicket WHERE fp_UniId = @v0", fp))
-        Assert.Equal("NAGY/EVA", Scalar("SELECT fppass_Name FROM istFapadTicketPassenger WHERE fppass_fp_UniId = @v0", fp))
+        Assert.Null(Sql("SELECT fp_UniId FROM istFapadTicket WHERE fp_RecordLocator = @p0", "MBXNB2"))
+        Dim fp As Object = Sql("SELECT fp_UniId FROM istFapadTicket WHERE fp_RecordLocator = @p0", "MBXNB1")
+        Assert.Equal("FR", Sql("SELECT fp_LCC FROM istFapadTicket WHERE fp_UniId = @p0", fp))
+        Assert.Equal("NAGY/EVA", Sql("SELECT fppass_Name FROM istFapadTicketPassenger WHERE fppass_fp_UniId = @p0", fp))
         Assert.Equal(1, Count("istFapadTicketSegment", "fpseg_fp_UniId", fp))
     End Sub
 
@@ -107,13 +90,13 @@ Public Class XmlMailboxTests
 
         Assert.Equal(CInt(Enums.XmlMailboxStatus.Success), Status(mail))
         Dim res As Object = Reservation("Partner Pál")
-        Assert.Equal("P-4711", Scalar("SELECT res_NumberSales FROM istReservation WHERE res_TechId = @v0", res))
-        Assert.Equal(3, CInt(Scalar("SELECT res_restype_UniId FROM istReservation WHERE res_TechId = @v0", res)))
-        Assert.Equal("Partner Pál", Scalar("SELECT respass_Name FROM istReservationPassenger WHERE respass_res_TechId = @v0", res))
-        Dim turn As Object = Scalar("SELECT resturn_UniId FROM istReservationTurn WHERE resturn_res_TechId = @v0", res)
-        Assert.Equal(turn, Scalar("SELECT resdet_resturn_UniId FROM istReservationDetail WHERE resdet_res_TechId = @v0", res))
-        Assert.Equal(10D, CDec(Scalar("SELECT resdet_DiscountPercent FROM istReservationDetail WHERE resdet_res_TechId = @v0", res)))
-        Assert.Equal(turn, Scalar("SELECT respassturn_resturn_UniId FROM istReservationPassengerTurn WHERE respassturn_res_TechId = @v0", res))
+        Assert.Equal("P-4711", Sql("SELECT res_NumberSales FROM istReservation WHERE res_TechId = @p0", res))
+        Assert.Equal(3, CInt(Sql("SELECT res_restype_UniId FROM istReservation WHERE res_TechId = @p0", res)))
+        Assert.Equal("Partner Pál", Sql("SELECT respass_Name FROM istReservationPassenger WHERE respass_res_TechId = @p0", res))
+        Dim turn As Object = Sql("SELECT resturn_UniId FROM istReservationTurn WHERE resturn_res_TechId = @p0", res)
+        Assert.Equal(turn, Sql("SELECT resdet_resturn_UniId FROM istReservationDetail WHERE resdet_res_TechId = @p0", res))
+        Assert.Equal(10D, CDec(Sql("SELECT resdet_DiscountPercent FROM istReservationDetail WHERE resdet_res_TechId = @p0", res)))
+        Assert.Equal(turn, Sql("SELECT respassturn_resturn_UniId FROM istReservationPassengerTurn WHERE respassturn_res_TechId = @p0", res))
         Assert.Equal(1, Count("istImportedReservationXML", "impresxml_res_TechId", res))
     End Sub
 
@@ -126,12 +109,12 @@ Public Class XmlMailboxTests
 
         Assert.Equal(CInt(Enums.XmlMailboxStatus.Success), Status(booked))
         Dim res As Object = Reservation("Posta Bea")
-        Assert.Equal("KOZPONT-PF-PF25-250701-250704", Scalar("SELECT res_PositionNumber FROM istReservation WHERE res_TechId = @v0", res))
-        Assert.Equal(180000D, CDec(Scalar("SELECT res_Price FROM istReservation WHERE res_TechId = @v0", res)))
+        Assert.Equal("KOZPONT-PF-PF25-250701-250704", Sql("SELECT res_PositionNumber FROM istReservation WHERE res_TechId = @p0", res))
+        Assert.Equal(180000D, CDec(Sql("SELECT res_Price FROM istReservation WHERE res_TechId = @p0", res)))
         Assert.Equal(2, Count("istReservationPassenger", "respass_res_TechId", res))
-        Dim det As Object = Scalar("SELECT resdet_UniId FROM istReservationDetail WHERE resdet_res_TechId = @v0", res)
-        Assert.Equal(3, CInt(Scalar("SELECT COUNT(*) FROM istReservationDetailCont WHERE resdetcont_resdet_UniId = @v0 AND resdetcont_Status = @v1", det, "OK")))
-        Assert.Equal(3, CInt(Scalar("SELECT SUM(accomcont_Booked) FROM istAccomodationCont WHERE accomcont_accomroomtype_UniId = @v0", fixture.RoomType)))
+        Dim det As Object = Sql("SELECT resdet_UniId FROM istReservationDetail WHERE resdet_res_TechId = @p0", res)
+        Assert.Equal(3, CInt(Sql("SELECT COUNT(*) FROM istReservationDetailCont WHERE resdetcont_resdet_UniId = @p0 AND resdetcont_Status = @p1", det, "OK")))
+        Assert.Equal(3, CInt(Sql("SELECT SUM(accomcont_Booked) FROM istAccomodationCont WHERE accomcont_accomroomtype_UniId = @p0", fixture.RoomType)))
 
         Assert.Equal(CInt(Enums.XmlMailboxStatus.Ignored), Status(isShort))
         Assert.Null(Reservation("Rövid Róbert"))
