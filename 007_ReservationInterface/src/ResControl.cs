@@ -103,10 +103,9 @@ namespace ReservationInterface
 		private const string ISRESERVATIONIMPORTALLOWED_RESEXCEPTION_MESSAGE = "Az importáló user irodájának nincs megfelelő iroda a istTravelAgency táblában!";
 
 		/// <summary>
-		/// Both tables are listed with no join condition, so the first row of the cross product
-		/// supplies the host.
+		/// The first active center row supplies the host.
 		/// </summary>
-		private const string EMAILSMTP_SELECT = "select center_SMTPHost from istCenterInsuranceSending, istCenter where center_SysActive = 1";
+		private const string EMAILSMTP_SELECT = "select center_SMTPHost from istCenter where center_SysActive = 1";
 		
 		public ResModel ResModel
 		{
@@ -318,7 +317,8 @@ namespace ReservationInterface
 		{
 			// The email is attempted before logging so the log entry can record whether a notice
 			// actually went out.
-			bool emailsent = this.SendResponseEmail(ex);
+			bool emailsent = false;
+			try { emailsent = this.SendResponseEmail(ex); } catch (Exception) { }
 			this.Log(ex, emailsent);
 			// Rethrowing with "throw ex" resets the stack trace, so callers see the exception as
 			// raised here; the email and log steps above run first so the failure is always
@@ -347,8 +347,9 @@ namespace ReservationInterface
 
 						// Notification and logging run only after the save returns, so a failed
 						// save goes through the catch path with the failure subject instead.
-						bool emailsent = this.SendResponseEmail(null);
-						this.Log(null, emailsent);
+						bool emailsent = false;
+						try { emailsent = this.SendResponseEmail(null); } catch (Exception) { }
+						try { this.Log(null, emailsent); } catch (Exception) { }
 					} 
 					else
 						throw new ReservationImportNotAllowedException("A foglalás importálás nem engedélyezett az importáló felhasználó irodájánál!");
