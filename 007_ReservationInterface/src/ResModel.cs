@@ -38,6 +38,7 @@ namespace ReservationInterface
 
 		ResDetModel _resdet;
 		ResPassModel _respass;
+		private DataRow _currentRow;
 		public ResDetModel ResDetModel
 		{
 			get { return _resdet; }
@@ -58,7 +59,7 @@ namespace ReservationInterface
 			_respass = new ResPassModel(conn);
 		}
 		/// <summary>
-		/// Returns trag_UID of the tour operator of the first row. It throws when the agency is not
+		/// Returns trag_UID of the tour operator of the row being processed. It throws when the agency is not
 		/// found or its UID is empty. A DBNull trag_UID makes the string cast throw
 		/// InvalidCastException instead.
 		/// </summary>
@@ -72,7 +73,7 @@ namespace ReservationInterface
 			p.Direction = ParameterDirection.Input;
 			// The filter is passed as SQL text to the stored procedure. The id is concatenated, so
 			// it must be an integer value in the row.
-			p.Value = " trag_UniId = " + Table.Rows[0]["_res_TourOperator_tragUniId"];
+			p.Value = " trag_UniId = " + _currentRow["_res_TourOperator_tragUniId"];
 			da.SelectCommand.Parameters.Add(p);
 			DataTable dt = new DataTable();
 			da.Fill(dt);
@@ -110,13 +111,13 @@ namespace ReservationInterface
 			return "";
 		}
 		/// <summary>
-		/// Looks up prog_Code by the upper-cased program name of the first row. The query compares
+		/// Looks up prog_Code by the upper-cased program name of the row being processed. The query compares
 		/// prog_Name without UPPER. With several matches, the first row returned is used.
 		/// </summary>
 		private string GetProgCode()
 		{
 			SqlDataAdapter da = Commons.InitDA(false, GETPROGCODE_COMMAND, Connection);
-			da.SelectCommand.Parameters.AddWithValue("@ProgName", Table.Rows[0]["_res_Programname"].ToString().ToUpper());
+			da.SelectCommand.Parameters.AddWithValue("@ProgName", _currentRow["_res_Programname"].ToString().ToUpper());
 			DataTable dt = new DataTable();
 			da.Fill(dt);
 			if (dt.Rows.Count > 0)
@@ -281,9 +282,8 @@ namespace ReservationInterface
 				// the database on each pass.
 				row["res_user_TechId"] = Commons.GetCenterImportUserTechId(Connection);
 				row["res_office_TechId"] = Commons.GetCenterImportUserOfficeTechId(Connection);
-				// The position number comes from the dates of this row. However,
-				// PositionNumberGenerate reads the agency and program from Table.Rows[0], not from
-				// this row.
+				// The position number comes from the dates, agency and program of this row.
+				_currentRow = row;
 				row["res_PositionNumber"] = 
 					PositionNumberGenerate(row["res_DateFrom"].ToString(), row["res_DateTo"].ToString());
 				// Every imported reservation gets reservation type 5 through RESTYPE_UNIID.
