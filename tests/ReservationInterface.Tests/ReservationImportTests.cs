@@ -120,6 +120,13 @@ namespace ReservationInterface.Tests
 			return ResXmlParserTests.SampleXml(db.TourOperatorTrag.ToString(), db.SalesTrag.ToString()).Replace("Kiss Anna</megrendelo_nev>", clientName + "</megrendelo_nev>");
 		}
 
+		/// <summary>The last service's accommodation renamed to one that is not in the database.</summary>
+		private static string UnknownAccommodation(string xml)
+		{
+			int last = xml.LastIndexOf("Hotel Napfény");
+			return xml.Substring(0, last) + "Nincs ilyen szálló" + xml.Substring(last + "Hotel Napfény".Length);
+		}
+
 		[Fact]
 		public void ImportsAReservationWithItsServicesAndPassengersAndMailsTheImportUser()
 		{
@@ -167,13 +174,46 @@ namespace ReservationInterface.Tests
 		}
 
 		[Fact]
+		public void TheImportUserIsMailedWhenTheCentreHasNoInsuranceSendingRow()
+		{
+			db.Scalar("DELETE FROM istCenterInsuranceSending");
+			try
+			{
+				int techId = (int)db.Import(Xml("Biztositas Nelkul")).ResModel.Table.Rows[0]["res_TechId"];
+				Assert.Single(db.Mails("ResTechId: " + techId));
+			}
+			finally
+			{
+				db.Scalar("INSERT INTO istCenterInsuranceSending (centerinssend_center_UniId) VALUES (1)");
+			}
+		}
+
+		[Fact]
+		public void WithTheMailServerDownTheImportStillSucceedsOrFailsOnItsOwnAndIsLogged()
+		{
+			db.Scalar("UPDATE istCenter SET center_SMTPHost = '127.0.0.2' WHERE center_SysActive = 1");
+			try
+			{
+				int techId = (int)db.Import(Xml("Levelezes Nelkul")).ResModel.Table.Rows[0]["res_TechId"];
+				Assert.Equal(1, Convert.ToInt32(db.Scalar("SELECT COUNT(*) FROM istReservation WHERE res_TechId = @t", "@t", techId)));
+				Assert.Equal(1, Convert.ToInt32(db.Scalar("SELECT COUNT(*) FROM istEventLog WHERE eventlog_eventtype_UniId = 128 AND eventlog_Param1 LIKE @p AND eventlog_Param2 LIKE 'E-mail küldés nem történt!%'",
+					"@p", "%res_TechId: " + techId)));
+
+				string failures = "SELECT COUNT(*) FROM istEventLog WHERE eventlog_eventtype_UniId = 129 AND eventlog_Param1 LIKE 'ReservationInterface.ResException: Ilyen nevű szállás nincs az adatbázisban!%'";
+				int logged = Convert.ToInt32(db.Scalar(failures));
+				Assert.Throws<ResException>(() => db.Import(UnknownAccommodation(Xml("Levelezes Nelkul Hibas"))));
+				Assert.Equal(logged + 1, Convert.ToInt32(db.Scalar(failures)));
+			}
+			finally
+			{
+				db.Scalar("UPDATE istCenter SET center_SMTPHost = '127.0.0.1' WHERE center_SysActive = 1");
+			}
+		}
+
+		[Fact]
 		public void AnUnknownAccommodationRollsTheWholeReservationBack()
 		{
-			string xml = Xml("Rollback Teszt");
-			int last = xml.LastIndexOf("Hotel Napfény");
-			xml = xml.Substring(0, last) + "Nincs ilyen szálló" + xml.Substring(last + "Hotel Napfény".Length);
-
-			Assert.Throws<ResException>(() => db.Import(xml));
+			Assert.Throws<ResException>(() => db.Import(UnknownAccommodation(Xml("Rollback Teszt"))));
 			Assert.Equal(0, Convert.ToInt32(db.Scalar("SELECT COUNT(*) FROM istReservation WHERE res_ClientName = @n", "@n", "Rollback Teszt")));
 			Assert.Single(db.Mails("Ilyen nevű szállás nincs az adatbázisban!"));
 		}
