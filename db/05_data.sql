@@ -40,7 +40,7 @@ VALUES (1, 1, N'Központ', N'Központ', '1011', 'Budapest', N'Fő utca 1.', N'Ma
     '', 0)
 GO
 
--- The single rows istCenter is joined with (IserverService.vb:19, ResControl.cs:110).
+-- The centre's insurance-sending row, and its Colombus row, the single row istCenter is joined with (IserverService.vb:19).
 INSERT INTO istCenterInsuranceSending (centerinssend_center_UniId) VALUES (1)
 GO
 INSERT INTO istCenterColombusConfig (centercolombus_center_UniId) VALUES (1)

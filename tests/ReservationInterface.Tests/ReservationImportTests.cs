@@ -10,9 +10,9 @@ namespace ReservationInterface.Tests
 {
 	/// <summary>
 	/// The rows an individual-reservation import looks up, added once to the test database (SQL
-	/// stand-in with db/'s settings rows: the centre, its istCenterInsuranceSending row and the
-	/// position-number options): the centre is pointed at an import user whose office's agency allows
-	/// the import, at a default realize service and at 127.0.0.1 as SMTP host.
+	/// stand-in with db/'s settings rows: the centre and the position-number options): the centre is
+	/// pointed at an import user whose office's agency allows the import, at a default realize service
+	/// and at 127.0.0.1 as SMTP host.
 	/// </summary>
 	public class ImportDatabase
 	{
