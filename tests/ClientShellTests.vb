@@ -205,14 +205,20 @@ Public Class ClientShellTests
         End Using
     End Sub
 
+    ''' <summary>Opens the error-mail settings screen as its menu item does and starts modifying it.</summary>
+    Private Shared Function ModifyErrorMailSettings(ByVal main As MainForm) As DataForm
+        Dim args As New Hashtable
+        args.Add("Cmd", "Show")
+        Call New ErrorMailControl(main).DoCommand(main, args)
+        Dim view As DataForm = main.WhichForm
+        main.Modify_Command.PerformClick()
+        Return view
+    End Function
+
     <Fact>
     Public Sub ErrorMailSettingsAreSavedAndUsedToMailAnError()
         Using main As MainForm = OpenMain(), guard As New DialogGuard
-            Dim args As New Hashtable
-            args.Add("Cmd", "Show")
-            Call New ErrorMailControl(main).DoCommand(main, args)
-            Dim view As DataForm = main.WhichForm
-            main.Modify_Command.PerformClick()
+            Dim view As DataForm = ModifyErrorMailSettings(main)
             For Each field As String() In New String()() {New String() {"tbSmtp", "127.0.0.1"}, New String() {"tbName", "iserver@mail.local"}, _
                                                           New String() {"tbSubject", "Shell"}, New String() {"tbEmail", "errors@mail.local"}}
                 ' Typed as a user does: a field's text reaches its row when the focus leaves it.
@@ -240,11 +246,7 @@ Public Class ClientShellTests
     Public Sub AFailedSaveShowsTheErrorFormWhoseOkMailsTheReport()
         CaltaVik.Globals.Version = New Version(1, 0)
         Using main As MainForm = OpenMain(), guard As New DialogGuard
-            Dim args As New Hashtable
-            args.Add("Cmd", "Show")
-            Call New ErrorMailControl(main).DoCommand(main, args)
-            Dim view As DataForm = main.WhichForm
-            main.Modify_Command.PerformClick()
+            Dim view As DataForm = ModifyErrorMailSettings(main)
             Dim subject As Windows.Forms.Control = view.Controls.Find("tbSubject", True)(0)
             subject.Focus()
             subject.Text = "Failed save"
