@@ -76,7 +76,7 @@ Public MustInherit Class AbstractDataClass
         Finally
             'rollback
             Try
-                regTr.Rollback()
+                If Not regTr Is Nothing Then regTr.Rollback()
             Catch ex As System.InvalidOperationException
             End Try
 
