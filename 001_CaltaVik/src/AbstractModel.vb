@@ -268,13 +268,13 @@ Public MustInherit Class AbstractModel
         _userTechId = userTechId
         _generateWhereForFilter = True
 
-        Me.DataAdapter.SelectCommand = connection.CreateCommand()
+        Me.DataAdapter.SelectCommand = Me.Connection.CreateCommand()
 
-        Me.DataAdapter.SelectCommand.Connection = connection
+        Me.DataAdapter.SelectCommand.Connection = Me.Connection
         _filterDataAdapter = New SqlClient.SqlDataAdapter
 
-        Me.FilterDataAdapter.SelectCommand = connection.CreateCommand()
-        Me.FilterDataAdapter.SelectCommand.Connection = connection
+        Me.FilterDataAdapter.SelectCommand = Me.Connection.CreateCommand()
+        Me.FilterDataAdapter.SelectCommand.Connection = Me.Connection
 
         Me.GenerateSqlCommands = False
     End Sub
@@ -414,6 +414,7 @@ Public MustInherit Class AbstractModel
                 Me.FilterDataAdapter.SelectCommand.Parameters.Add("@filters", CObj(filterExpr))
                 Me.FilterDataAdapter.SelectCommand.Parameters.Add("@sort", CObj(sortExpr))
             End If
+            Me.Table.Clear()
             Me.FilterDataAdapter.SelectCommand.Transaction = Me.Transaction
             Me.FilterDataAdapter.Fill(Me.Table)
             Me.dv.Table = Me.Table
@@ -436,7 +437,7 @@ Public MustInherit Class AbstractModel
             Me.FilterDataAdapter.Fill(Me.Table)
             Me.dv.Table = Me.Table
         Catch ex As SqlClient.SqlException
-            If Not (Me.Transaction.Connection Is Nothing) Then
+            If Not (Me.Transaction Is Nothing) AndAlso Not (Me.Transaction.Connection Is Nothing) Then
                 Me.Transaction.Rollback()
             End If
             Throw
@@ -461,13 +462,13 @@ Public MustInherit Class AbstractModel
             Throw
         Finally
             createdRow = Nothing
-            'Please note that the order is important
-            'Children must be saved before SaveExternalDependencies
-            ' of descendants that use children data
-            Me.SetForeignKeys()
-            Me.SaveChildren()
-            Me.SetOriginalIds()
         End Try
+        'Please note that the order is important
+        'Children must be saved before SaveExternalDependencies
+        ' of descendants that use children data
+        Me.SetForeignKeys()
+        Me.SaveChildren()
+        Me.SetOriginalIds()
     End Sub
 
 
@@ -503,20 +504,20 @@ Public MustInherit Class AbstractModel
             End If
         End If
         If Not Me.DataAdapter.InsertCommand Is Nothing Then
-            Me.DataAdapter.InsertCommand.Transaction = transaction
+            Me.DataAdapter.InsertCommand.Transaction = Me.Transaction
         End If
         If Not Me.DataAdapter.UpdateCommand Is Nothing Then
-            Me.DataAdapter.UpdateCommand.Transaction = transaction
+            Me.DataAdapter.UpdateCommand.Transaction = Me.Transaction
         End If
         If Not Me.DataAdapter.DeleteCommand Is Nothing Then
-            Me.DataAdapter.DeleteCommand.Transaction = transaction
+            Me.DataAdapter.DeleteCommand.Transaction = Me.Transaction
         End If
         If Not Me.DataAdapter.SelectCommand Is Nothing Then
-            Me.DataAdapter.SelectCommand.Transaction = transaction
+            Me.DataAdapter.SelectCommand.Transaction = Me.Transaction
         End If
 
         If Not Me.FilterDataAdapter.SelectCommand Is Nothing Then
-            Me.FilterDataAdapter.SelectCommand.Transaction = transaction
+            Me.FilterDataAdapter.SelectCommand.Transaction = Me.Transaction
         End If
 
     End Sub
@@ -526,6 +527,7 @@ Public MustInherit Class AbstractModel
         Me.Transaction.Commit()
 
         Me.Transaction.Dispose()
+        Me.ClearTransaction()
         createdRow = Nothing
     End Sub
 
@@ -534,7 +536,16 @@ Public MustInherit Class AbstractModel
         Me.Transaction.Rollback()
 
         Me.Transaction.Dispose()
+        Me.ClearTransaction()
         createdRow = Nothing
+    End Sub
+
+    Private Sub ClearTransaction()
+        If Me.ShareTransaction Then
+            _sharedTransaction = Nothing
+        Else
+            _transaction = Nothing
+        End If
     End Sub
     'Presune kurzor na prekzne misto pred prvni zaznream
     Public Function MoveBeforeFirst() As Boolean
@@ -750,6 +761,7 @@ Public MustInherit Class AbstractModel
         result = Nothing
         Me.BeforeDoCommand(Sender, Args)
         Me.AfterDoCommand(Sender, Args)
+        Return result
     End Function
 
     Public Overridable Function BeforeDoCommand(ByVal sender As Object, ByVal args As System.Collections.Hashtable) As Boolean Implements ICommand.BeforeDoCommand
