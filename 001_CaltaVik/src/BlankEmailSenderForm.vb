@@ -115,7 +115,7 @@ Public Class BlankEmailSenderForm
             ' The parameter file is fully written before MailSender.exe is started.
             fp.WriteParamFile()
 
-            Dim myP As New Process
+            Using myP As New Process
             Dim myPStart As New ProcessStartInfo("MailSender.exe")
             myPStart.CreateNoWindow = True
             myPStart.UseShellExecute = False
@@ -124,9 +124,12 @@ Public Class BlankEmailSenderForm
             myP.StartInfo = myPStart
 
             myP.Start()
-            ' Waits at most 60 seconds. Exit code 0 counts as sent; any other code counts as
-            ' failed.
-            myP.WaitForExit(60000)
+            ' Waits at most 60 seconds, then ends the process. Exit code 0 counts as sent; any
+            ' other code counts as failed.
+            If Not myP.WaitForExit(60000) Then
+                myP.Kill()
+                myP.WaitForExit()
+            End If
 
             If myP.ExitCode = 0 Then
 
@@ -146,6 +149,7 @@ Public Class BlankEmailSenderForm
 
                 Me.DialogResult = Windows.Forms.DialogResult.No
             End If
+            End Using
         Catch ex As Exception
             Dim errorstring As String
             Dim str1 As String = ""
@@ -157,14 +161,14 @@ Public Class BlankEmailSenderForm
             ' empty. Text past the fourth piece is not logged.
             errorstring = ex.ToString.Replace(ChrW(13) & ChrW(10), "")
             If errorstring.Length >= 200 Then
-                str1 = errorstring.Substring(0, 199)
+                str1 = errorstring.Substring(0, 200)
                 If errorstring.Length >= 400 Then
-                    str2 = errorstring.Substring(200, 199)
+                    str2 = errorstring.Substring(200, 200)
                     If errorstring.Length >= 600 Then
-                        str3 = errorstring.Substring(400, 199)
+                        str3 = errorstring.Substring(400, 200)
 
                         If errorstring.Length >= 800 Then
-                            str4 = errorstring.Substring(600, 199)
+                            str4 = errorstring.Substring(600, 200)
                         Else
                             str4 = errorstring.Substring(600)
                         End If
