@@ -214,12 +214,12 @@ Namespace Controls
 
                                     Case Else
                                         ' With DecimalPlaces 2, a digit typed after the comma in
-                                        ' "12,34" is rejected. Digits before the comma are still
-                                        ' accepted.
+                                        ' "12,34" is rejected unless it replaces a selection. Digits
+                                        ' before the comma are still accepted.
                                         If Me.Text.IndexOf(",") <> -1 Then
                                             'SI INTRODUJIMOS OTRO NUMERO EN EL TEXTO,
                                             'LO BORRAMOS SI ESTA INVALIDANDO EL NUMERO DE DECIMALES
-                                            If _DecimalPlaces = Me.Text.Split(",")(1).Length And Me.SelectionStart > Me.Text.IndexOf(",") Then theKeyEvent.Handled = True
+                                            If _DecimalPlaces = Me.Text.Split(",")(1).Length And Me.SelectionStart > Me.Text.IndexOf(",") And Me.SelectionLength = 0 Then theKeyEvent.Handled = True
                                         End If
 
                                 End Select
@@ -364,7 +364,7 @@ Namespace Controls
                             'STORES NUMBER OF POINTS
                             intCountPoints = CType(NewText.Split(",")(0).Length(), Short)
                             'INSERTS POINTS FOR THOUSANDS
-                            For My_Loop2 = 1 To intCountPoints \ 3
+                            For My_Loop2 = 1 To (intCountPoints - 1) \ 3
                                 IntegerCount = My_Loop2 * 3
                                 ' Positions come from the original digit count. Inserting from the
                                 ' right keeps the positions still to be used valid.
