@@ -681,6 +681,7 @@ Public Class DataForm
                         Exit Sub 'Ha nem sikerült menteni a programozó történetesen kódból hívta meg a mentést, 
                     End If       ' ezért volt atranzakciós hiba, ezért nem akarja érvényesiteni a változtatásokat
                     Transaction.Commit()
+                    Transaction = Nothing
                     RaiseEvent _AfterCommit()
                     ParentView.Table.DataSet.AcceptChanges() ' Elfogadom adattáblába került összes változást
                     If _Log Then
@@ -688,8 +689,9 @@ Public Class DataForm
                         WriteToLog(DataLogId, Me.Name, ParentTableCM.Current.Item(0).ToString, GetFieldValue(LogField1), GetFieldValue(LogField2), GetFieldValue(LogField3), Nothing)
                     End If
                     If Not SaveArgs.Cancel Then
+                        Dim WasAddNew As Boolean = (_FormState = FormStates.AddNew)
                         FormState = FormStates.Browse ' Visszaállitom a formstate-et
-                        If MaxRowsInPage = 1 And _FormState = FormStates.AddNew Then
+                        If MaxRowsInPage = 1 And WasAddNew Then
                             ParentTableCM.RemoveAt(0)
                             ParentView.Table.AcceptChanges()
                         End If
@@ -771,7 +773,7 @@ Public Class DataForm
                         FormState = FormStates.Browse
                         Select Case SearchResult.Rows.Count
                             Case 0
-                                ID = Me._ID
+                                ID = IdBack
                                 MsgBox("A keresésnek nincs eredménye!", MsgBoxStyle.Information, Me.Name)
                             Case 1
                                 ID = CInt(SearchResult.Rows(0)(ColumnPrefix & "_UniId"))
