@@ -36,7 +36,7 @@ Public Class DataReader
                 _DataTable.Rows.Add(_Row)
                 ' AcceptChanges marks loaded rows Unchanged, so a later save does not insert them
                 ' again.
-                _DataTable.Rows(_Counter - 1).AcceptChanges()
+                _Row.AcceptChanges()
                 _Counter = _Counter + 1
             End While
 
