@@ -48,6 +48,7 @@ Public Class ErrorMailControl
             Me.View.Show()
 
         End If
+        Return Result
     End Function
 End Class
 #End Region
