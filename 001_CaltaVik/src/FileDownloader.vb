@@ -9,12 +9,13 @@ Public Class FileDownloader
         ' TargetPath is created or truncated before the request is sent.
         Dim MyFileStream As New FileStream(TargetPath, FileMode.Create)
         Dim MyWebRequest As WebRequest
-        Dim MyWebResponse As WebResponse
-        Dim MyStream As Stream
+        Dim MyWebResponse As WebResponse = Nothing
+        Dim MyStream As Stream = Nothing
         Dim myBuffer() As [Byte]
         Dim Ret As Integer
         Dim BufferLength As Integer
 
+        Try
         MyWebRequest = WebRequest.Create(SourcePath)
 
         ' The empty proxy makes the request go direct, ignoring system proxy settings.
@@ -32,8 +33,11 @@ Public Class FileDownloader
             Ret = MyStream.Read(myBuffer, 0, BufferLength)
         End While
 
-        MyFileStream.Close()
-        MyStream.Close()
+        Finally
+            MyFileStream.Close()
+            If MyStream IsNot Nothing Then MyStream.Close()
+            If MyWebResponse IsNot Nothing Then MyWebResponse.Close()
+        End Try
 
     End Function
 
