@@ -603,9 +603,9 @@ Public Class Globals
                 End If
             Case "ComboBox"
                 If Control.SelectedIndex = -1 Or Control.SelectedIndex = 0 Then
-                    Return False
-                Else
                     Return True
+                Else
+                    Return False
                 End If
             Case "DateTimePicker"
                 If Control.Text = "1900.01.01." Then
@@ -642,7 +642,7 @@ Public Class Globals
                     Case "c_"
                         result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = '" & Control.Text.Replace("'", "''") & "'"
                     Case "n_"
-                        result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = " & Control.Text.Replace(",", ".")
+                        result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = " & String2Decimal(Control.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
                 End Select
 
             Case "ComboBox"
@@ -1324,7 +1324,7 @@ Public Class Globals
     End Function
 
     Public Shared Function GetAvailableInsuranceCompanies() As DataTable
-        Dim commandText As String = "select distinct insco_TechId, insco_Name, insco_CompanyName from istInsuranceCompany, istInsuranceCardRange where insco_SysActive=1 and inscardrange_SysActive=1 and insco_TechId=inscardrange_insco_TechId and ((inscardrange_DateFrom<=GETDATE() or inscardrange_DateFrom is null) or (GETDATE()<=inscardrange_DateTo or inscardrange_DateTo IS NULL))"
+        Dim commandText As String = "select distinct insco_TechId, insco_Name, insco_CompanyName from istInsuranceCompany, istInsuranceCardRange where insco_SysActive=1 and inscardrange_SysActive=1 and insco_TechId=inscardrange_insco_TechId and ((inscardrange_DateFrom<=GETDATE() or inscardrange_DateFrom is null) and (GETDATE()<=inscardrange_DateTo or inscardrange_DateTo IS NULL))"
 
         Return ExecuteReader(commandText)
     End Function
