@@ -55,7 +55,7 @@ Public Class InputDialog
 
     Public Shared Function ShowInputDialog(ByVal inputPrompt As String, _
                 ByVal text As String, ByVal inputText As String, ByVal owner As Form) As String
-        Dim dlg As New InputDialog
+        Using dlg As New InputDialog
 
         dlg.Text = text
         dlg.InputPrompt = inputPrompt
@@ -68,6 +68,7 @@ Public Class InputDialog
         Else
             Return ""
         End If
+        End Using
     End Function
 
 End Class
