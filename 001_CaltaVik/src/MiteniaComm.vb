@@ -28,13 +28,16 @@ Public Function Login() As Boolean
    Me.MiteniaCommForm.Show()
    ' DoEvents lets the status window paint before the blocking web call.
    Windows.Forms.Application.DoEvents()
+   Try
    If Not IsNothing(Me.MiteniaService) Then
       If Me.MiteniaService.ClientLogin(Globals.GetIPAddress() + " (" + System.Environment.MachineName() & ")", CType(Me.CenterRow("center_NALogin"), Byte()), CType(Me.CenterRow("center_NAPassword"), Byte()), CType(Me.CenterRow("center_TechId"), Integer)) Then
          Me.logged_in = True
          Login = True
       End If
    End If
+   Finally
    Me.MiteniaCommForm.Hide()
+   End Try
 End Function
 ' Program adatok lekérése a Nutráról.
 Public Function GetCatalogProgram() As DataSet
