@@ -48,7 +48,8 @@ Public Class ScrollText
 
     Protected Sub ScrollingText_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Panel.Dock = DockStyle.Fill
-        ' Overwrites any text set through SetText before the control loads.
+        ' Uses the default credits only when no text was set through SetText before the control loads.
+        If String.IsNullOrEmpty(_Text) Then
         _Text = "Közreműködtek:" & vbCr & vbCr & _
                 "Minta Péter" & vbCr & _
                 "Példa Katalin" & vbCr & _
@@ -61,6 +62,7 @@ Public Class ScrollText
                 "Epszilon Tamás" & vbCr & _
                 "Zéta Réka" & vbCr & _
                 "Éta Dániel"
+        End If
 
         Loadtext()
         tmrScroll.Interval = _Delay
@@ -194,6 +196,12 @@ Public Class ScrollText
     End Property
 
     Public Sub scroll()
+        For Each Item As Lines In TextToScroll
+            If Item.Label IsNot Nothing Then
+                Me.Panel.Controls.Remove(Item.Label)
+                Item.Label.Dispose()
+            End If
+        Next
         Me.Loadtext()
         FixFontSize() 'Fix the font size incase the user changed the size of the font property while the program is running
         tmrScroll.Interval = _Delay
@@ -207,13 +215,12 @@ Public Class ScrollText
         For Each Items As Lines In TextToScroll
             Application.DoEvents()
             ' The text is split again on every tick, so a new SetText value shows without
-            ' reloading, as long as it has at least as many lines as there are labels.
-            Items.Label.Text = _Text.Split(vbCr)(Count).ToString.Trim 'Get a line from the text to be scrolled
+            ' reloading; with fewer lines than labels, the lines repeat.
             If Count > UBound(_Text.Split(vbCr)) Then
                 Count = 0
-            Else
-                Count += 1
             End If
+            Items.Label.Text = _Text.Split(vbCr)(Count).ToString.Trim 'Get a line from the text to be scrolled
+            Count += 1
 
             'Move the label up slightly
             If Items.Label.Top > (Items.Label.Height - 35) Then
@@ -263,11 +270,12 @@ Public Class ScrollText
     End Sub
 
     Private Sub ScrollText_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+        Dim WasEnabled As Boolean = tmrScroll.Enabled
         tmrScroll.Enabled = False
         ' This only affects how many labels the next Loadtext creates; existing labels are not
         ' rebuilt.
         MaxLines = CByte((Me.Height / 15) + 2)
-        tmrScroll.Enabled = True
+        tmrScroll.Enabled = WasEnabled
     End Sub
 
     Private Sub Panel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel.Paint
