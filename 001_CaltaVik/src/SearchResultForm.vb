@@ -91,7 +91,7 @@ Partial Public NotInheritable Class SearchResultForm
         If Me.CurrentRow <> Me.SearchResultGrid.CurrentRowIndex Then
             ' The parent's table must have an integer column named ColumnPrefix followed by
             ' "_UniId". A DBNull fails the cast.
-            Me.ParentDataForm.ID = CType(Me.ParentDataForm.SearchResult.Rows(Me.SearchResultGrid.CurrentRowIndex)(Me.ParentDataForm.ColumnPrefix & "_UniId"), System.Int32)
+            Me.ParentDataForm.ID = CType(Me.ParentView(Me.SearchResultGrid.CurrentRowIndex)(Me.ParentDataForm.ColumnPrefix & "_UniId"), System.Int32)
             Me.CurrentRow = Me.SearchResultGrid.CurrentRowIndex
         End If
     End Sub
