@@ -76,22 +76,22 @@ Public Class SessionControl
         Dim c As String = ""
         Dim d As String = ""
         If length > 800 Then
-            d = ex.Substring(600, 199)
-            c = ex.Substring(400, 199)
-            b = ex.Substring(200, 199)
-            a = ex.Substring(0, 199)
+            d = ex.Substring(600, 200)
+            c = ex.Substring(400, 200)
+            b = ex.Substring(200, 200)
+            a = ex.Substring(0, 200)
         ElseIf length > 600 Then
             d = ex.Substring(600, length - 600)
-            c = ex.Substring(400, 199)
-            b = ex.Substring(200, 199)
-            a = ex.Substring(0, 199)
+            c = ex.Substring(400, 200)
+            b = ex.Substring(200, 200)
+            a = ex.Substring(0, 200)
         ElseIf length > 400 Then
             c = ex.Substring(400, length - 400)
-            b = ex.Substring(200, 199)
-            a = ex.Substring(0, 199)
+            b = ex.Substring(200, 200)
+            a = ex.Substring(0, 200)
         ElseIf length > 200 Then
             b = ex.Substring(200, length - 200)
-            a = ex.Substring(0, 199)
+            a = ex.Substring(0, 200)
         Else
             a = ex.Substring(0, length)
         End If
