@@ -45,11 +45,10 @@ Public Class SessionModel
         Me.BeginTransaction()
         Try
             Me.Save()
+            Me.Commit()
         Catch
             Me.Rollback()
             Throw
-        Finally
-            Me.Commit()
         End Try
     End Sub
 
