@@ -100,6 +100,8 @@ Public Class SqlCommandInitializer
       Return SqlDbType.Bit
     ElseIf column.DataType Is GetType(Byte()) Then
       Return SqlDbType.VarBinary
+    ElseIf column.DataType Is GetType(Double) Then
+      Return SqlDbType.Float
     Else
       Return SqlDbType.BigInt
     End If
@@ -282,7 +284,7 @@ Public Class SqlCommandInitializer
     End If
 
     'Замена FilterExpr
-    select_page = select_page.Replace("@filter", FilterExpr)
+    select_page = select_page.Replace("@filter", IIf(FilterExpr <> "", "(" + FilterExpr + ")", ""))
     If SortExpr = "" Then
       select_page = select_page.Replace("@sort", IdColumn.ColumnName)
     Else
@@ -317,7 +319,7 @@ Public Class SqlCommandInitializer
       rows_count = rows_count.Replace("@sysactive", "")
     End If
 
-    rows_count = rows_count.Replace("@filter", FilterExpr)
+    rows_count = rows_count.Replace("@filter", IIf(FilterExpr <> "", "(" + FilterExpr + ")", ""))
 
     DirectCast(SelectRowsCountCommand, SqlClient.SqlCommand).CommandText = rows_count
 
@@ -422,7 +424,7 @@ Public Class SqlCommandInitializer
 #End Region
 
   Public Function Clone() As Object Implements System.ICloneable.Clone
-    Return New SqlCommandInitializer(Table, FilterExpr)
+    Return New SqlCommandInitializer(Table, FilterExpr, SortExpr, PageCount, RowsInPage)
   End Function
 
   Protected Overridable Function SysActiveFieldName() As String
