@@ -102,10 +102,12 @@ Public Class SupplierClass
         ' loaded row. An unknown supplier id fails here at Rows(0).
         Me._SupplierTypeTable = Globals.ExecuteReader("SELECT * FROM istSupplierType WHERE supptype_UniId=" & MyBase.MyDataTable.Rows(0)("supp_supptype_UniId").ToString, Nothing, Nothing, False, Nothing, -1)
 
-        ' A reservation is only built when the row links one; otherwise _Reservation keeps
-        ' whatever it held before.
+        ' A reservation is only built when the row links one; otherwise _Reservation is
+        ' cleared to Nothing.
         If MyBase.MyDataTable.Rows(0)("supp_res_TechId") > 0 Then
             Me._Reservation = New ReservationClass(CInt(MyBase.MyDataTable.Rows(0)("supp_res_TechId")), MyBase.SqlConn)
+        Else
+            Me._Reservation = Nothing
         End If
     End Sub
 
