@@ -37,6 +37,7 @@ Public Class isfFramework
         ' Setting Text replaces what the constructor wrote, so the list is rebuilt here instead of
         ' added to.
         VersionsRTB.Text = GetHostnameAndIpAddress()
+        count = 0
         SearchNetFrameWorkVersions("C")
 
         GetNetFrameworkFromRegistry()
@@ -70,7 +71,7 @@ Public Class isfFramework
                 End If
             Next
         Else
-            ' count is never reset, so each failed lookup moves on from the last drive tried.
+            ' count is reset before each scan from C; each failed lookup moves on to the next drive.
             ' Checking count <= 4 keeps the index inside DrivesName, and at most C to G are
             ' scanned.
             count = count + 1
