@@ -551,7 +551,8 @@ Public Class MainForm
         End If
     End Sub
     Private Sub Cancel_Command_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles Cancel_Command.Click
-        If _WhichForm.FormState = FormStates.AddNew Or _WhichForm.FormState = FormStates.Modify Then
+        If _WhichForm.FormState = FormStates.AddNew Or _WhichForm.FormState = FormStates.Modify Or _
+                _WhichForm.FormState = FormStates.SaveFailed Then
             Me.e.NavigatorButton = NavigatorButtons.CancelSaveBTN : Me.e.NavigatorEventType = NavigatorEventTypes.Edit
             _WhichForm.NavigatorEvents(Me.e)
         End If
