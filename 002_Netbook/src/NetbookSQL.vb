@@ -72,9 +72,8 @@ Public Function Save() As Int32
         End If
         ' The transaction is never rolled back explicitly. When a step throws, Close in the
         ' Finally block ends the connection with the transaction still pending, and SQL Server
-        ' discards its work. Rows already passed through an adapter Update have had their changes
-        ' accepted in the dataset. After such a failure the dataset can show them as saved
-        ' although nothing was committed.
+        ' discards its work. Changes are accepted in the dataset only after the commit, so after
+        ' such a failure the rows keep their pending state and can be saved again.
         Dim Transaction As SqlTransaction = Me.Connection.BeginTransaction
 
         ' A command run on a connection with a pending local transaction must carry that
@@ -100,6 +99,11 @@ Public Function Save() As Int32
         Me.FapadTicketSegmentDA.SelectCommand.Transaction = Transaction
         Me.FapadTicketSegmentDA.UpdateCommand.Transaction = Transaction
 
+        Me.FapadTicketDA.AcceptChangesDuringUpdate = False
+        Me.FapadTicketFareDA.AcceptChangesDuringUpdate = False
+        Me.FapadTicketPassengerDA.AcceptChangesDuringUpdate = False
+        Me.FapadTicketSegmentDA.AcceptChangesDuringUpdate = False
+
 
         ' The header goes first because the child rows take its key. Update runs the insert,
         ' update or delete procedure for each row according to its RowState and skips unchanged
@@ -113,16 +117,22 @@ Public Function Save() As Int32
         ' row by default.
         Dim parent_fp_uniid As Int32 = CInt(Me.FapadTicketDS1.istFapadTicket.Rows(0)("fp_UniId"))
         ' Every child row is overwritten, not only new ones, so a row loaded with another header's
-        ' key is moved to this one. Setting a column on a row marked Deleted throws. The child
-        ' tables must not hold deleted rows when these loops run.
+        ' key is moved to this one. Setting a column on a row marked Deleted throws, so such rows
+        ' are skipped; their delete commands need only the original key.
         For Each row As NetbookDS.istFapadTicketFareRow In Me.FapadTicketDS1.istFapadTicketFare
-            row.fpfare_fp_UniId = parent_fp_uniid
+            If row.RowState <> DataRowState.Deleted Then
+                row.fpfare_fp_UniId = parent_fp_uniid
+            End If
         Next
         For Each row As NetbookDS.istFapadTicketPassengerRow In Me.FapadTicketDS1.istFapadTicketPassenger
-            row.fppass_fp_UniId = parent_fp_uniid
+            If row.RowState <> DataRowState.Deleted Then
+                row.fppass_fp_UniId = parent_fp_uniid
+            End If
         Next
         For Each row As NetbookDS.istFapadTicketSegmentRow In Me.FapadTicketDS1.istFapadTicketSegment
-            row.fpseg_fp_UniId = parent_fp_uniid
+            If row.RowState <> DataRowState.Deleted Then
+                row.fpseg_fp_UniId = parent_fp_uniid
+            End If
         Next
         ' Children are written only after the parent key has been set on each of them, and in the
         ' same transaction as the header.
@@ -133,6 +143,10 @@ Public Function Save() As Int32
         ' Nothing becomes durable until this commit, and an exception in any earlier step skips
         ' it.
         Transaction.Commit()
+        Me.FapadTicketDS1.istFapadTicket.AcceptChanges()
+        Me.FapadTicketDS1.istFapadTicketFare.AcceptChanges()
+        Me.FapadTicketDS1.istFapadTicketPassenger.AcceptChanges()
+        Me.FapadTicketDS1.istFapadTicketSegment.AcceptChanges()
         Return saved
 
     Finally
