@@ -25,8 +25,13 @@ Public Class nu3b2bParser
             ' Both lookups must run before the assignments below, because they read the partner's
             ' original tour operator and sales ids, which those assignments overwrite with the
             ' internal ones.
-            TOTId = CType(CaltaVik.Globals.ExecuteScalar("SELECT client_TechId FROM istClient WHERE client_SysActive = 1 AND client_trag_UniId = " & reservation.res_client_TechId_TourOperator.ToString, curConnection, False), Integer)
-            SalesId = CType(CaltaVik.Globals.ExecuteScalar("SELECT client_TechId FROM istClient WHERE client_SysActive = 1 AND client_trag_UniId = " & reservation.res_client_TechId_Sales.ToString, curConnection, False), Integer)
+            Dim totResult As Object = CaltaVik.Globals.ExecuteScalar("SELECT client_TechId FROM istClient WHERE client_SysActive = 1 AND client_trag_UniId = " & reservation.res_client_TechId_TourOperator.ToString, curConnection, False)
+            Dim salesResult As Object = CaltaVik.Globals.ExecuteScalar("SELECT client_TechId FROM istClient WHERE client_SysActive = 1 AND client_trag_UniId = " & reservation.res_client_TechId_Sales.ToString, curConnection, False)
+            If totResult Is Nothing OrElse IsDBNull(totResult) OrElse salesResult Is Nothing OrElse IsDBNull(salesResult) Then
+                Throw New InvalidOperationException("No active client matches the reservation's tour operator or sales id.")
+            End If
+            TOTId = CType(totResult, Integer)
+            SalesId = CType(salesResult, Integer)
 
             reservation.res_user_TechId = 25
             reservation.res_office_TechId = 1
