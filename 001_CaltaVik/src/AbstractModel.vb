@@ -533,7 +533,8 @@ Public MustInherit Class AbstractModel
 
 
     Public Sub Rollback()
-        Me.Transaction.Rollback()
+        'Save has already rolled back after an SQL error
+        If Not (Me.Transaction.Connection Is Nothing) Then Me.Transaction.Rollback()
 
         Me.Transaction.Dispose()
         Me.ClearTransaction()
