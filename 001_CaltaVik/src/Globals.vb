@@ -255,9 +255,9 @@ Public Class Globals
         Dim HostnameAndIpAddressLength As Integer = HostnameAndIpAddress.Length
         Dim Params As String
 
-        If Param1.Length >= 200 Then Param1 = Param1.Substring(0, 199)
-        If Param2.Length >= 200 Then Param2 = Param2.Substring(0, 199)
-        If Param3.Length >= 200 Then Param3 = Param3.Substring(0, 199)
+        If Param1.Length >= 200 Then Param1 = Param1.Substring(0, 200)
+        If Param2.Length >= 200 Then Param2 = Param2.Substring(0, 200)
+        If Param3.Length >= 200 Then Param3 = Param3.Substring(0, 200)
         If Param4.Length + HostnameAndIpAddressLength >= 200 Then Param4 = Param4.Substring(0, 199 - HostnameAndIpAddressLength - 1)
 
         Param4 += HostnameAndIpAddress
