@@ -44,16 +44,20 @@ Public Function GetCatalogProgram() As DataSet
    Me.MiteniaCommForm.MessageLabel.Text = "Adatok lekérése a Nutráról."
    Me.MiteniaCommForm.Show()
    Windows.Forms.Application.DoEvents()
+   Try
    If Not IsNothing(Me.MiteniaService) Then
       GetCatalogProgram = Me.MiteniaService.GetCatalogProgram()
    End If
+   Finally
    Me.MiteniaCommForm.Hide()
+   End Try
 End Function
 
 Public Function GetServices(ByVal args As Hashtable) As DataSet
    Me.MiteniaCommForm.MessageLabel.Text = "Adatok lekérése a Nutráról."
    Me.MiteniaCommForm.Show()
    Windows.Forms.Application.DoEvents()
+   Try
    If Not IsNothing(Me.MiteniaService) Then
       ' Hashtable keys are case-sensitive. A missing key becomes 0 for numbers and
       ' DateTime.MinValue for dates.
@@ -65,13 +69,16 @@ Public Function GetServices(ByVal args As Hashtable) As DataSet
             CType(args("ServiceFilterType"), Int16), _
             CType(args("DateFilterType"), Int16))
    End If
+   Finally
    Me.MiteniaCommForm.Hide()
+   End Try
 End Function
 
 Public Function GetTransportStages(ByVal args As Hashtable) As Data.DataSet
    Me.MiteniaCommForm.MessageLabel.Text = "Adatok lekérése a Nutráról."
    Me.MiteniaCommForm.Show()
    Windows.Forms.Application.DoEvents()
+   Try
    If Not IsNothing(Me.MiteniaService) Then
       GetTransportStages = Me.MiteniaService.GetTransportStages( _
             CType(args("trag_UniId"), Integer), _
@@ -79,12 +86,15 @@ Public Function GetTransportStages(ByVal args As Hashtable) As Data.DataSet
             CType(args("OnlyTransport"), Boolean), _
             CType(args("ReservationDS"), DataSet))
    End If
+   Finally
    Me.MiteniaCommForm.Hide()
+   End Try
 End Function
 Public Function GetAccomCont(ByVal args As Hashtable) As DataSet
    Me.MiteniaCommForm.MessageLabel.Text = "Adatok lekérése a Nutráról."
    Me.MiteniaCommForm.Show()
    Windows.Forms.Application.DoEvents()
+   Try
    If Not IsNothing(Me.MiteniaService) Then
       GetAccomCont = Me.MiteniaService.GetAccomCont( _
             CType(args("trag_UniId"), Integer), _
@@ -92,20 +102,25 @@ Public Function GetAccomCont(ByVal args As Hashtable) As DataSet
             CType(args("DateTo"), DateTime), _
             CType(args("accomroomtype_UniId"), Integer))
    End If
+   Finally
    Me.MiteniaCommForm.Hide()
+   End Try
 End Function
 
 Public Function ReservationSending(ByVal args As Hashtable) As Data.DataSet
    Me.MiteniaCommForm.MessageLabel.Text = "Foglalás mentése a Nutrára"
    Me.MiteniaCommForm.Show()
    Windows.Forms.Application.DoEvents()
+   Try
    If Not IsNothing(Me.MiteniaService) Then
       ' The key is spelled "ResevationXML", and callers must use exactly that key.
       ReservationSending = Me.MiteniaService.ReservationSending( _
             CType(args("trag_UniId"), Integer), _
             CType(args("ResevationXML"), String))
    End If
+   Finally
    Me.MiteniaCommForm.Hide()
+   End Try
 End Function
 
 Public Sub Logout()
@@ -114,9 +129,12 @@ Public Sub Logout()
       Me.MiteniaCommForm.MessageLabel.Text = Globals.GetMessage(362)
       Me.MiteniaCommForm.Show()
       Windows.Forms.Application.DoEvents()
+      Try
       MsgBox(Me.MiteniaService.Logout())
       Me.logged_in = False
+      Finally
       Me.MiteniaCommForm.Hide()
+      End Try
    End If
 End Sub
 End Class
