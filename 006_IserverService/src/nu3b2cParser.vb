@@ -113,7 +113,11 @@ Public Class nu3b2cParser
             reservationDr.res_restype_UniId = 3
             reservationDr.res_user_TechId = CInt(ExecuteScalar("SELECT center_user_TechId_B2C FROM istCenter WHERE center_SysActive = 1", Nothing, False))
         Else
-            reservationDr.res_client_TechId_Sales = CInt(ExecuteScalar("SELECT client_TechId FROM istClient WHERE client_SysActive = 1 AND client_trag_UniId = " & B2CResRow.loggedtrag_UniId.ToString, Nothing, False))
+            Dim salesResult As Object = ExecuteScalar("SELECT client_TechId FROM istClient WHERE client_SysActive = 1 AND client_trag_UniId = " & B2CResRow.loggedtrag_UniId.ToString, Nothing, False)
+            If salesResult Is Nothing OrElse IsDBNull(salesResult) Then
+                Throw New InvalidOperationException("No active client matches the reservation's sales id.")
+            End If
+            reservationDr.res_client_TechId_Sales = CInt(salesResult)
             reservationDr.res_restype_UniId = 4
             reservationDr.res_user_TechId = CInt(ExecuteScalar("SELECT center_user_TechId_B2B FROM istCenter WHERE center_SysActive = 1", Nothing, False))
         End If
