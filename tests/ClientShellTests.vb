@@ -242,24 +242,30 @@ Public Class ClientShellTests
         End Using
     End Sub
 
+    ''' <summary>Modifies the error-mail settings and saves them while their table is gone, so the save fails.</summary>
+    Private Shared Function SaveErrorMailSettingsWithoutTheirTable(ByVal main As MainForm) As DataForm
+        Dim view As DataForm = ModifyErrorMailSettings(main)
+        Dim subject As Windows.Forms.Control = view.Controls.Find("tbSubject", True)(0)
+        subject.Focus()
+        subject.Text = "Failed save"
+        view.Controls.Find("tbName", True)(0).Focus()
+        Sql("DROP TABLE nutErrorMailSettings")
+        Try
+            main.Ok_Command.PerformClick()
+        Finally
+            Sql("CREATE TABLE nutErrorMailSettings (ems_UniId int IDENTITY(1,1) PRIMARY KEY, ems_Email nvarchar(255) NULL, " & _
+                   "ems_name nvarchar(255) NULL, ems_SmtpServer nvarchar(255) NULL, ems_Subject nvarchar(255) NULL)")
+            Sql("INSERT INTO nutErrorMailSettings (ems_name, ems_Email, ems_Subject, ems_SmtpServer) VALUES ('iserver@iroda.local', 'hiba@iroda.local', 'Hiba', '127.0.0.1')")
+        End Try
+        Windows.Forms.Application.DoEvents()
+        Return view
+    End Function
+
     <Fact>
     Public Sub AFailedSaveShowsTheErrorFormWhoseOkMailsTheReport()
         CaltaVik.Globals.Version = New Version(1, 0)
         Using main As MainForm = OpenMain(), guard As New DialogGuard
-            Dim view As DataForm = ModifyErrorMailSettings(main)
-            Dim subject As Windows.Forms.Control = view.Controls.Find("tbSubject", True)(0)
-            subject.Focus()
-            subject.Text = "Failed save"
-            view.Controls.Find("tbName", True)(0).Focus()
-            Sql("DROP TABLE nutErrorMailSettings")
-            Try
-                main.Ok_Command.PerformClick()
-            Finally
-                Sql("CREATE TABLE nutErrorMailSettings (ems_UniId int IDENTITY(1,1) PRIMARY KEY, ems_Email nvarchar(255) NULL, " & _
-                       "ems_name nvarchar(255) NULL, ems_SmtpServer nvarchar(255) NULL, ems_Subject nvarchar(255) NULL)")
-                Sql("INSERT INTO nutErrorMailSettings (ems_name, ems_Email, ems_Subject, ems_SmtpServer) VALUES ('iserver@iroda.local', 'hiba@iroda.local', 'Hiba', '127.0.0.1')")
-            End Try
-            Windows.Forms.Application.DoEvents()
+            Dim view As DataForm = SaveErrorMailSettingsWithoutTheirTable(main)
             Assert.Contains(guard.Shown, Function(d) d.Contains("Hálózati hiba!") AndAlso d.Contains("nutErrorMailSettings"))
             Assert.True(main.Visible AndAlso view.Visible AndAlso main.WhichForm Is view)
             view.Close()
@@ -353,6 +359,20 @@ Public Class ClientShellTests
         Assert.Contains("X-Envelope-From: office@mail.local", mail)
         Assert.Contains("X-Envelope-To: client@mail.local, copy@mail.local", mail)
         Assert.Contains("export18.txt", mail)
+    End Sub
+
+    <Fact>
+    Public Sub CancelAfterAFailedSaveLeavesTheFailedScreenForBrowsing()
+        CaltaVik.Globals.Version = New Version(1, 0)
+        Using main As MainForm = OpenMain(), guard As New DialogGuard
+            Dim view As DataForm = SaveErrorMailSettingsWithoutTheirTable(main)
+            Assert.True(main.Ok_Command.Enabled)
+            ' Esc, as the user presses it on the screen.
+            GetType(MainForm).GetMethod("CheckShortCut", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                .Invoke(main, New Object() {view, New Windows.Forms.KeyEventArgs(Windows.Forms.Keys.Escape)})
+            Assert.False(main.Ok_Command.Enabled)
+            view.Close()
+        End Using
     End Sub
 
     <Fact>

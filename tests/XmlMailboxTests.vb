@@ -101,6 +101,15 @@ Public Class XmlMailboxTests
     End Sub
 
     <Fact>
+    Public Sub B2BReservationOfAPartnerWithNoActiveClientIsRefused()
+        Dim mail As Integer = Post(2, Xml("b2b.xml").Replace("<res_client_TechId_TourOperator>1<", "<res_client_TechId_TourOperator>999<").Replace("Partner Pál", "Idegen Ida"))
+        fixture.Invoke("ReadXmlMailbox")
+
+        Assert.Equal(CInt(Enums.XmlMailboxStatus.IserverError), Status(mail))
+        Assert.Null(Reservation("Idegen Ida"))
+    End Sub
+
+    <Fact>
     Public Sub B2COrderBooksTheContingentAndAShortOneIsRolledBackAndReported()
         Dim order As String = Xml("b2c.xml").Replace("#PROGSERV#", fixture.ProgServ.ToString).Replace("#SERVPRICE#", fixture.ServPrice.ToString)
         Dim booked As Integer = Post(3, order.Replace("#CLIENT#", "Posta Bea").Replace("#MAIL#", "posta.bea@example.com").Replace("#ROOMS#", "1"))
