@@ -205,6 +205,67 @@ Public Class ClientShellTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ASearchForTextWithAQuoteAndACommaFindsItsRow()
+        Sql("INSERT INTO istCountry (country_SysActive, country_Code) VALUES (1, @p0)", "O'B, 21")
+        Using main As MainForm = OpenMain(), guard As New DialogGuard
+            Dim form As New CountryForm
+            main.FormBirth(form, Nothing)
+            form.Key(Windows.Forms.Keys.Control Or Windows.Forms.Keys.K)
+            form.Code.Text = "'B, 2"
+            main.Ok_Command.PerformClick()
+            guard.Check()
+            Assert.Equal("O'B, 21", form.Code.Text)
+            form.Close()
+        End Using
+    End Sub
+
+    ''' <summary>Calls a protected member of a grid column, as its DataGrid does.</summary>
+    Private Shared Sub GridCall(ByVal column As Windows.Forms.DataGridColumnStyle, ByVal name As String, ByVal ParamArray args() As Object)
+        column.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, args.Select(Function(a) a.GetType()).ToArray(), Nothing).Invoke(column, args)
+    End Sub
+
+    <Fact>
+    Public Sub GridColumnsWriteOnlyTheUsersChoiceAndPaintValuesTheListLacks()
+        Dim rooms As New DataTable("rooms")
+        rooms.Columns.Add("id", GetType(Integer)) : rooms.Columns.Add("name", GetType(String))
+        rooms.Rows.Add(1, "Egyágyas") : rooms.Rows.Add(2, "Kétágyas") : rooms.Rows.Add(3, DBNull.Value)
+        Dim table As New DataTable("res")
+        table.Columns.Add("date", GetType(Date)) : table.Columns.Add("room", GetType(Integer))
+        table.Rows.Add(New Date(2025, 1, 5), 1) : table.Rows.Add(New Date(2025, 2, 7), 2) : table.Rows.Add(New Date(2025, 3, 9), 3) : table.Rows.Add(New Date(2025, 4, 2), 9)
+        table.AcceptChanges()
+        Dim dateColumn As New DataGridTimePickerColumn With {.MappingName = "date"}
+        Dim roomColumn As New DataGridComboBoxColumn With {.MappingName = "room", .DataSource = rooms, .DisplayMember = "name", .ValueMember = "id"}
+        Dim style As New Windows.Forms.DataGridTableStyle With {.MappingName = "res"}
+        style.GridColumnStyles.Add(dateColumn) : style.GridColumnStyles.Add(roomColumn)
+        Using form As New Windows.Forms.Form, grid As New Windows.Forms.DataGrid, picture As New Drawing.Bitmap(100, 20)
+            grid.TableStyles.Add(style) : grid.DataSource = table
+            form.Controls.Add(grid) : form.Show()
+            Dim rows As Windows.Forms.CurrencyManager = CType(grid.BindingContext(table), Windows.Forms.CurrencyManager)
+            Dim cell As New Drawing.Rectangle(0, 0, 100, 20)
+            ' The grid starts editing its current date cell when shown; Esc ends that. Stepping then
+            ' through two date cells without a change writes nothing into the second row.
+            GridCall(dateColumn, "Abort", 0)
+            For row As Integer = 0 To 1
+                GridCall(dateColumn, "Edit", rows, row, cell, False, "", True)
+                GridCall(dateColumn, "Commit", rows, row)
+            Next
+            Assert.False(table.Rows(1).HasVersion(DataRowVersion.Proposed))
+            ' A letter typed into the list-only combo picks a room; its id is written, not its name.
+            Dim combo As Windows.Forms.ComboBox = CType(GetType(DataGridComboBoxColumn).GetField("myCombo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(roomColumn), Windows.Forms.ComboBox)
+            GridCall(roomColumn, "Edit", rows, 0, cell, False, "", True)
+            GetType(Windows.Forms.Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(combo, New Object() {New Windows.Forms.KeyPressEventArgs("K"c)})
+            combo.SelectedValue = 2
+            GridCall(roomColumn, "Commit", rows, 0)
+            Assert.Equal(2, table.Rows(0)("room"))
+            ' A room whose name is empty, and one the list does not hold, paint without an error.
+            Using g As Drawing.Graphics = Drawing.Graphics.FromImage(picture)
+                GridCall(roomColumn, "Paint", g, cell, rows, 2)
+                GridCall(roomColumn, "Paint", g, cell, rows, 3)
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>Opens the error-mail settings screen as its menu item does and starts modifying it.</summary>
     Private Shared Function ModifyErrorMailSettings(ByVal main As MainForm) As DataForm
         Dim args As New Hashtable
@@ -442,7 +503,11 @@ Public Class ClientShellTests
             field("SourcesCB").Text = "Manual Feed"
             CType(field("Issues"), Windows.Forms.NumericUpDown).Value = 2
             CType(field("ThisPages"), Windows.Forms.RadioButton).Checked = True
-            field("PageFrom").Text = "2" : field("PageTo").Text = "3"
+            field("PageFrom").Text = "a2" : field("PageTo").Text = "3" ' pasted, so the digit filter of the keys did not see it
+            CType(field("OKBTN"), Windows.Forms.Button).PerformClick()
+            Assert.Equal(New String() {"Hiba Kérem adja meg a nyomtatási tartományt!"}, guard.Shown)
+            guard.Shown.Clear()
+            field("PageFrom").Text = "2"
             CType(field("OKBTN"), Windows.Forms.Button).PerformClick()
             guard.Check()
             Assert.Equal(Windows.Forms.DialogResult.OK, dlg.DialogResult)

@@ -49,7 +49,7 @@ Public Class DataGridTimePickerColumn
 	Protected Overrides Function Commit(ByVal dataSource As CurrencyManager, ByVal rowNum As Integer) As Boolean
 		' Empty bounds plus hiding hands the cell back to Paint.
 		timePicker.Bounds = System.Drawing.Rectangle.Empty
-		AddHandler timePicker.ValueChanged, AddressOf TimePickerValueChanged
+		RemoveHandler timePicker.ValueChanged, AddressOf TimePickerValueChanged
 		timePicker.Visible = False
 
 		' Nothing changed since Edit, so the row is left untouched, but the grid still sees a
@@ -188,8 +188,8 @@ Public Class DataGridComboBoxColumn
 	Private myCombo As New ComboBox()
 	Private isEditing As Boolean
     ''' <summary>
-    ''' Set to True by a key press and False by opening the list. It decides whether Commit writes
-    ''' the typed Text or SelectedValue.
+    ''' Set to True by a key press and False by opening the list or by Commit. It decides whether
+    ''' Commit writes the typed Text or SelectedValue; a list-only combo always writes SelectedValue.
     ''' </summary>
     Private _isWritten As Boolean = False
 
@@ -266,9 +266,9 @@ Public Class DataGridComboBoxColumn
     Protected Overrides Function Commit(ByVal dataSource As System.Windows.Forms.CurrencyManager, ByVal rowNum As Integer) As Boolean
 
         Me.myCombo.Bounds = System.Drawing.Rectangle.Empty
-        AddHandler Me.myCombo.SelectedValueChanged, AddressOf Me.ComboBoxValueChanged
-        AddHandler Me.myCombo.KeyPress, AddressOf Me.ComboBoxKeyPress
-        AddHandler Me.myCombo.DropDown, AddressOf Me.ComboBoxDropDown
+        RemoveHandler Me.myCombo.SelectedValueChanged, AddressOf Me.ComboBoxValueChanged
+        RemoveHandler Me.myCombo.KeyPress, AddressOf Me.ComboBoxKeyPress
+        RemoveHandler Me.myCombo.DropDown, AddressOf Me.ComboBoxDropDown
         If (Not Me.isEditing) Then
             Return True
         End If
@@ -276,11 +276,12 @@ Public Class DataGridComboBoxColumn
         Me.isEditing = False
         Try
             Dim val As Object
-            If (Not Me._isWritten) Then
+            If (Not Me._isWritten) OrElse Me.myCombo.DropDownStyle = ComboBoxStyle.DropDownList Then
                 val = Me.myCombo.SelectedValue
             Else
                 val = Me.myCombo.Text
             End If
+            Me._isWritten = False
 
             ' The value is written only when the row holds DBNull or a different value. Any error
             ' from the comparison or the write is ignored, and Commit still returns True.
@@ -363,14 +364,14 @@ Public Class DataGridComboBoxColumn
             rect.Offset(0, 2)
             rect.Height -= 2
 
-            ' DataSource must be a DataTable holding a row that matches the filter, e.g. "Id=5".
-            ' The value is inserted without quotes, and the first matching row supplies the text.
+            ' DataSource must be a DataTable. The value is quoted in the filter, e.g. "Id='5'", and
+            ' the first matching row supplies the text; no match or a null text paints nothing.
             If Not Me.IsDisplayAndValueMemberAreSame() Then
                 Dim dt As DataTable
-                Dim dr As DataRow
+                Dim dr() As DataRow
                 dt = CType(Me.myCombo.DataSource, Data.DataTable)
-                dr = dt.Select(Me.myCombo.ValueMember & "=" & value.ToString())(0)
-                str = dr.Item(Me.myCombo.DisplayMember)
+                dr = dt.Select(Me.myCombo.ValueMember & "='" & value.ToString().Replace("'", "''") & "'")
+                str = If(dr.Length > 0, dr(0).Item(Me.myCombo.DisplayMember).ToString(), "")
             Else
                 str = CStr(Me.GetColumnValueAtRow(source, rowNum))
             End If

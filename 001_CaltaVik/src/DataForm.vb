@@ -758,18 +758,15 @@ Public Class DataForm
                     _ID = -2
                     FormState = FormStates.Search
                 Case NavigatorButtons.SeekBTN
-                    Dim Criteria As String = GenCmd(Me)
+                    Dim Params As New List(Of SqlClient.SqlParameter)
+                    Dim Criteria As String = GenCmd(Me, Params)
                     If Criteria <> "" Then
                         Criteria = Strings.Right(Criteria, Criteria.Length - 1)
-                        Criteria = "SELECT * FROM " & ParentView.Table.TableName & " WHERE" & _
-                        Criteria.Replace("@", "").Replace("= '", "LIKE '%").Replace("',", "%' AND").Replace(",", " AND")
-                        If Strings.Right(Criteria, 1) = "'" Then ' Ha utoljára szerepel egy darab '
-                            Criteria = Strings.Left(Criteria, Criteria.Length - 1) & "%'"
-                        End If
+                        Criteria = "SELECT * FROM " & ParentView.Table.TableName & " WHERE" & Criteria.Replace(",", " AND")
                         Criteria &= CStr(IIf(SysActive, " AND " & ColumnPrefix & "_SysActive = 1", "")) & CStr(IIf((ParentTableFilter.Length > 0), " AND " & ParentTableFilter, "")) & " ORDER BY " & CStr(IIf((ParentTableSort.Length > 0), ParentTableSort, ColumnPrefix & "_UniId"))   ' hogy alapértelmezett sort-al rendezze a találatokat
 
                         SearchResult.Rows.Clear()
-                        ExecuteReader(Criteria, Connection, SearchResult, False, Nothing, -1)
+                        ExecuteReader(Criteria, Connection, SearchResult, False, Nothing, -1, Params)
                         FormState = FormStates.Browse
                         Select Case SearchResult.Rows.Count
                             Case 0

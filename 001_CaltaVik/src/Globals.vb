@@ -573,17 +573,17 @@ Public Class Globals
         Return Age
     End Function
 
-    Public Shared Function GenCmd(ByVal Obj As Object) As String
+    Public Shared Function GenCmd(ByVal Obj As Object, ByVal Params As List(Of SqlClient.SqlParameter)) As String
         Dim CommandText As String = ""
 
         For Each Control As Object In Obj.Controls
             If Not Control.GetType.Name = "Label" AndAlso Not IsNothing(Control.Tag) Then
                 If Control.Tag.IndexOf("CONTAINER") <> -1 Then
-                    CommandText &= GenCmd(Control)
+                    CommandText &= GenCmd(Control, Params)
                 ElseIf Not Control.Tag = "" Then
                     If Control.Tag.IndexOf("SEARCH") <> -1 Then
                         If Not IsEmpty(Control) Then
-                            CommandText &= WhichControl(Control)
+                            CommandText &= WhichControl(Control, Params)
                         End If
                     End If
                 End If
@@ -629,7 +629,13 @@ Public Class Globals
         End Select
     End Function
 
-    Private Shared Function WhichControl(ByVal Control As Object) As String
+    ''' <summary>Adds the value as the next search parameter and gives its name.</summary>
+    Private Shared Function SearchParam(ByVal Params As List(Of SqlClient.SqlParameter), ByVal Value As Object) As String
+        Params.Add(New SqlClient.SqlParameter("@p" & Params.Count, Value))
+        Return Params(Params.Count - 1).ParameterName
+    End Function
+
+    Private Shared Function WhichControl(ByVal Control As Object, ByVal Params As List(Of SqlClient.SqlParameter)) As String
         Dim result As String
         Dim selector As String
         Dim selector1 As String
@@ -640,65 +646,65 @@ Public Class Globals
                 selector = Left(Control.Name, 2)
                 Select Case selector
                     Case "c_"
-                        result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = '" & Control.Text.Replace("'", "''") & "'"
+                        result += ", " & Right(Control.Name, Control.Name.Length - 2) & " LIKE " & SearchParam(Params, "%" & Control.Text & "%")
                     Case "n_"
-                        result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = " & String2Decimal(Control.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
+                        result += ", " & Right(Control.Name, Control.Name.Length - 2) & " = " & SearchParam(Params, String2Decimal(Control.Text))
                 End Select
 
             Case "ComboBox"
                 selector1 = Left(Control.Name, 2)
                 Select Case selector1
                     Case "c_"
-                        result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = '" & Control.Text.Replace("'", "''") & "'"
+                        result += ", " & Right(Control.Name, Control.Name.Length - 2) & " LIKE " & SearchParam(Params, "%" & Control.Text & "%")
                     Case "n_"
-                        result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = " & Control.SelectedValue.ToString
+                        result += ", " & Right(Control.Name, Control.Name.Length - 2) & " = " & SearchParam(Params, Control.SelectedValue)
                     Case "i_"
-                        result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = " & Control.SelectedIndex.ToString
+                        result += ", " & Right(Control.Name, Control.Name.Length - 2) & " = " & SearchParam(Params, Control.SelectedIndex)
                 End Select
 
             Case "ListBox"
                 selector2 = Left(Control.Name, 2)
                 Select Case selector2
                     Case "c_"
-                        result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = '" & Control.Text.Replace("'", "''") & "'"
+                        result += ", " & Right(Control.Name, Control.Name.Length - 2) & " LIKE " & SearchParam(Params, "%" & Control.Text & "%")
                     Case "n_"
-                        result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = " & Control.SelectedValue.ToString
+                        result += ", " & Right(Control.Name, Control.Name.Length - 2) & " = " & SearchParam(Params, Control.SelectedValue)
                 End Select
 
             Case "DateTimePicker"
                 selector = Left(Control.Name, 2)
                 Select Case selector
                     Case "t_"
-                        result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = '" & Control.Value.ToLongTimeString & "'"
+                        result += ", " & Right(Control.Name, Control.Name.Length - 2) & " LIKE " & SearchParam(Params, "%" & Control.Value.ToLongTimeString & "%")
                     Case "d_"
-                        result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = '" & Control.Value.ToShortDateString & "'"
+                        result += ", " & Right(Control.Name, Control.Name.Length - 2) & " LIKE " & SearchParam(Params, "%" & Control.Value.ToShortDateString & "%")
                 End Select
 
             Case "CheckBox"
-                result += ", @" & Control.Name & " = " & Control.Checked.ToString
+                result += ", " & Control.Name & " = " & SearchParam(Params, Control.Checked)
 
             Case "RadioButton"
-                result += ", @" & Control.Name & " = " & Control.Checked.ToString
+                result += ", " & Control.Name & " = " & SearchParam(Params, Control.Checked)
 
             Case "NumericUpDown"
-                result += ", @" & Control.Name & " = " & Control.Value.ToString.Replace(",", ".")
+                result += ", " & Control.Name & " = " & SearchParam(Params, Control.Value)
 
             Case "C1DateEdit"
                 selector1 = Left(Control.Name, 2)
                 Select Case selector1
                     Case "t_"
-                        result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = '" & Control.Value.ToLongTimeString & "'"
+                        result += ", " & Right(Control.Name, Control.Name.Length - 2) & " LIKE " & SearchParam(Params, "%" & Control.Value.ToLongTimeString & "%")
                     Case "d_"
-                        result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = '" & Control.Value.ToShortDateString & "'"
+                        result += ", " & Right(Control.Name, Control.Name.Length - 2) & " LIKE " & SearchParam(Params, "%" & Control.Value.ToShortDateString & "%")
                 End Select
 
             Case "C1TextBox"
                 selector1 = Left(Control.Name, 2)
                 Select Case selector1
                     Case "c_"
-                        result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = '" & Control.Text.Replace("'", "''") & "'"
+                        result += ", " & Right(Control.Name, Control.Name.Length - 2) & " LIKE " & SearchParam(Params, "%" & Control.Text & "%")
                     Case "n_"
-                        result += ", @" & Right(Control.Name, Control.Name.Length - 2) & " = " & Control.Text.Replace(",", ".")
+                        result += ", " & Right(Control.Name, Control.Name.Length - 2) & " = " & SearchParam(Params, Control.Text.Replace(",", "."))
                 End Select
 
         End Select
@@ -819,7 +825,7 @@ Public Class Globals
         Return Name.Replace(" ", "")
     End Function
 
-    Public Shared Function ExecuteReader(ByVal CommandText As String, Optional ByVal Connection As SqlClient.SqlConnection = Nothing, Optional ByVal DataTable As DataTable = Nothing, Optional ByVal NoCatch As Boolean = False, Optional ByVal MyTransAction As SqlClient.SqlTransaction = Nothing, Optional ByVal adapterTimeout As Integer = -1) As DataTable
+    Public Shared Function ExecuteReader(ByVal CommandText As String, Optional ByVal Connection As SqlClient.SqlConnection = Nothing, Optional ByVal DataTable As DataTable = Nothing, Optional ByVal NoCatch As Boolean = False, Optional ByVal MyTransAction As SqlClient.SqlTransaction = Nothing, Optional ByVal adapterTimeout As Integer = -1, Optional ByVal Params As List(Of SqlClient.SqlParameter) = Nothing) As DataTable
         Dim dt As DataTable
         Dim cmd As SqlClient.SqlCommand
 
@@ -830,6 +836,7 @@ Public Class Globals
             cmd = New SqlClient.SqlCommand(CommandText, New SqlClient.SqlConnection(ConnectionString))
         End If
 
+        If Not IsNothing(Params) Then cmd.Parameters.AddRange(Params.ToArray())
         If adapterTimeout = -1 Then
             cmd.CommandTimeout = DataAdapterTimeout
         Else

@@ -51,9 +51,9 @@ Public Class PrintDialog
                 Exit Sub
             End If
 
-            ' Keystrokes are limited to digits and MaxLength is 3, so the values are at most 999.
-            ' Pages are numbered from 1.
-            If CInt(PageFrom.Text) = 0 Or CInt(PageTo.Text) = 0 Then
+            ' Keystrokes are limited to digits and MaxLength is 3, so the values are at most 999;
+            ' pasted text that is not a number is refused here. Pages are numbered from 1.
+            If Not IsNumeric(PageFrom.Text) OrElse Not IsNumeric(PageTo.Text) OrElse CInt(PageFrom.Text) = 0 Or CInt(PageTo.Text) = 0 Then
                 MsgBox("Kérem adja meg a nyomtatási tartományt!", MsgBoxStyle.Exclamation, "Hiba")
                 Exit Sub
             End If
