@@ -39,7 +39,7 @@ Public Class BusinessClassTests
         Next
         chosen.Columns.Add("invdet_Name", GetType(String))
         chosen.Rows.Add(room, 0, 0, 1, 1D, 100D, 100D, "Szállás")
-        chosen.Rows.Add(trip, 0, 0, 1, 1D, 200D, 254D, "Utazás")
+        chosen.Rows.Add(trip, DBNull.Value, 0, 1, 1D, 200D, 254D, "Utazás") ' a pure service line: no stock id
 
         Using d As New Dialogs(Windows.Forms.DialogResult.Cancel)
             Assert.True(New InvoiceClass(inv, Connection()).Correction(chosen))

@@ -296,8 +296,8 @@ Public Class InvoiceClass
                 row = CorrectionTable.Rows(n)
                 SQLStr = "EXEC [dbo].[istInvoiceDetailSP_Insert] "
                 SQLStr &= " @invdet_inv_UniId=" & NewInvUniId.ToString & ","
-                SQLStr &= " @invdet_stock_UniId=" & row("invdet_stock_UniId").ToString & ","
-                SQLStr &= " @invdet_realserv_UniId=" & row("invdet_realserv_UniId").ToString & ","
+                SQLStr &= " @invdet_stock_UniId=@invdet_stock_UniId,"
+                SQLStr &= " @invdet_realserv_UniId=@invdet_realserv_UniId,"
                 SQLStr &= " @invdet_vat_UniId=" & row("invdet_vat_UniId").ToString & ","
                 SQLStr &= " @invdet_Amount=" & row("invdet_Amount").ToString & ","
                 ' ToString follows the current culture. Replacing the comma turns "12,5" into
@@ -307,8 +307,9 @@ Public Class InvoiceClass
                 SQLStr &= " @invdet_GrossPrice=" & row("invdet_GrossPrice_Corrected").ToString.Replace(",", ".") & ","
                 SQLStr &= " @invdet_GrossPriceHUF=" & (row("invdet_GrossPrice_Corrected") * ExchangeRate).ToString.Replace(",", ".") & ","
 
-                ' Only the name goes in as a real parameter. Parameters are cleared before and
-                ' after, so the VAT EXEC below runs with none.
+                ' The name and the stock and service ids, which may be NULL, go in as real
+                ' parameters. Parameters are cleared before and after, so the VAT EXEC below runs
+                ' with none.
                 SQLStr &= " @invdet_Name=@invdet_Name,"
                 Dim DetailName As String = ""
                 ' Only the first corrected line gets the "Helyes tételek:" header.
@@ -319,6 +320,8 @@ Public Class InvoiceClass
                 SQLCmd.CommandText = SQLStr
                 SQLCmd.Parameters.Clear()
                 SQLCmd.Parameters.AddWithValue("@invdet_Name", DetailName)
+                SQLCmd.Parameters.AddWithValue("@invdet_stock_UniId", row("invdet_stock_UniId"))
+                SQLCmd.Parameters.AddWithValue("@invdet_realserv_UniId", row("invdet_realserv_UniId"))
                 SQLCmd.ExecuteNonQuery()
                 SQLCmd.Parameters.Clear()
 
