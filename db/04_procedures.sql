@@ -260,7 +260,7 @@ CREATE PROCEDURE istFapadTicketSegmentSP_Update
     @fpseg_fp_UniId int, @fpseg_departureairport_UniId int, @fpseg_arrivalairport_UniId int,
     @fpseg_Class nvarchar(1), @fpseg_airline_UniId int, @fpseg_Date datetime, @fpseg_DepartureDate datetime,
     @fpseg_ArrivalDate datetime, @fpseg_Stops smallint, @fpseg_DepartureTerminal nvarchar(10),
-    @fpseg_ArrivalTerminal nvarchar(10), @Original_fpseg_UniId int, @fpseg_UniId int
+    @fpseg_ArrivalTerminal nvarchar(10), @fpseg_Plane nvarchar(20), @Original_fpseg_UniId int, @fpseg_UniId int
 AS
 BEGIN
     SET NOCOUNT ON
@@ -270,7 +270,7 @@ BEGIN
         fpseg_airline_UniId = @fpseg_airline_UniId, fpseg_Date = @fpseg_Date,
         fpseg_DepartureDate = @fpseg_DepartureDate, fpseg_ArrivalDate = @fpseg_ArrivalDate,
         fpseg_Stops = @fpseg_Stops, fpseg_DepartureTerminal = @fpseg_DepartureTerminal,
-        fpseg_ArrivalTerminal = @fpseg_ArrivalTerminal
+        fpseg_ArrivalTerminal = @fpseg_ArrivalTerminal, fpseg_Plane = @fpseg_Plane
     WHERE fpseg_UniId = @Original_fpseg_UniId
     SELECT * FROM istFapadTicketSegment WHERE fpseg_UniId = @Original_fpseg_UniId
 END

@@ -35,6 +35,7 @@ Public Class NetbookTests
             ids("LTN") = CodeRow(conn, "istAirport", "airport_UniId", "airport_Code", "LTN")
             ids("W6") = CodeRow(conn, "istAirline", "airline_UniId", "airline_CRSCode", "W6")
             ids("MR") = CodeRow(conn, "istMister", "mist_UniId", "mist_Name", "MR")
+            ids("EUR") = CodeRow(conn, "istCurrency", "curr_UniId", "curr_Name", "EUR")
             CodeRow(conn, "istOffice", "office_UniId", "office_PCC", "HU0501V")
             Scalar(conn, "UPDATE istOffice SET office_TechId=@v0 WHERE office_PCC=@v1", OfficeTechId, "HU0501V")
         End Using
@@ -66,8 +67,9 @@ Public Class NetbookTests
         Assert.True(t.fp_InvoiceBill)
         Assert.Equal(5, t.fp_paymode_UniId)
         Assert.Equal("TR778899", t.fp_TrId)
-        ' The fare adds (Total + Svc) * Num to GTotal; Summary sits outside Fare, where it is not read.
+        ' The fare adds (Total + Svc) * Num to GTotal; the Summary beside Fare sets it and the currency.
         Assert.Equal(75.49D, t.fp_GTotal)
+        Assert.Equal(ids("EUR"), t.fp_curr_UniId)
         Assert.Equal(20.5D, t.fp_TAX)
         Assert.Equal(5D, t.fp_ServiceFee)
         Assert.Equal("BUD->LTN->BUD", t.fp_Route)
@@ -88,12 +90,27 @@ Public Class NetbookTests
         Assert.Equal(ids("W6"), s0.fpseg_airline_UniId)
         Assert.Equal("A321", s0.fpseg_Plane)
         Assert.Equal(New Date(2024, 6, 10, 6, 10, 0), s1.fpseg_Date)
+        ' The second segment's Airline and Stops follow its Leg, as in the parser's sample.
+        Assert.Equal("A320", s1.fpseg_Plane)
+        Assert.Equal(1S, s1.fpseg_Stops)
 
         Assert.Equal(1, ds.istFapadTicketFare.Rows.Count)
         Dim f As Netbook.NetbookDS.istFapadTicketFareRow = CType(ds.istFapadTicketFare.Rows(0), Netbook.NetbookDS.istFapadTicketFareRow)
         Assert.Equal(CByte(1), f.fpfare_Num)
         Assert.Equal(49.99D, f.fpfare_BaseFare)
         Assert.Equal(70.49D, f.fpfare_Total)
+    End Sub
+
+    <Fact>
+    Public Sub EachBookingOfAListGetsTheRouteOfItsOwnLegs()
+        Codes()
+        Dim doc As New Xml.XmlDocument
+        doc.Load(FlightTicketParserTests.DataFile("netbook", "booking.xml"))
+        Dim oneWay As Xml.XmlNode = doc.DocumentElement.SelectSingleNode("Booking").CloneNode(True)
+        oneWay.SelectSingleNode("Bookdata/Flight").RemoveChild(oneWay.SelectSingleNode("Bookdata/Flight/Segment[2]"))
+        doc.DocumentElement.AppendChild(oneWay)
+        Dim ds As Netbook.NetbookDS = New Netbook.NetBookParser(New SqlClient.SqlConnection(TestEnv.ConnectionString)).StartParseString(doc.OuterXml)
+        Assert.Equal(New String() {"BUD->LTN->BUD 2", "BUD->LTN 1"}, ds.istFapadTicket.Rows.Cast(Of Netbook.NetbookDS.istFapadTicketRow)().Select(Function(r) r.fp_Route & " " & r.fp_Segments).ToArray())
     End Sub
 
     <Fact>
@@ -114,6 +131,13 @@ Public Class NetbookTests
             Assert.Equal(1, CInt(Scalar(conn, "SELECT COUNT(*) FROM istFapadTicketPassenger WHERE fppass_fp_UniId=@v0", id)))
             Assert.Equal(1, CInt(Scalar(conn, "SELECT COUNT(*) FROM istFapadTicketFare WHERE fpfare_fp_UniId=@v0", id)))
             Assert.Equal(2, CInt(Scalar(conn, "SELECT COUNT(*) FROM istFapadTicketSegment WHERE fpseg_fp_UniId=@v0", id)))
+
+            ' A plane edited after the save goes out with the segment's update.
+            Dim leg As Netbook.NetbookDS.istFapadTicketSegmentRow = CType(ds.istFapadTicketSegment.Rows(0), Netbook.NetbookDS.istFapadTicketSegmentRow)
+            leg.fpseg_Plane = "A319"
+            nbsql.Save()
+            conn.Open()
+            Assert.Equal("A319", Scalar(conn, "SELECT fpseg_Plane FROM istFapadTicketSegment WHERE fpseg_UniId=@v0", leg("fpseg_UniId")))
         End Using
     End Sub
 

@@ -311,10 +311,11 @@ Public Class NetBookParser
 
             Dim unkoKi As NetbookDS.istFapadTicketRow
             For Each unkoKi In NetbookDS1.istFapadTicket
-                ' Every ticket row gets the route and segment count built from all segment
-                ' rows in the dataset, not only from its own legs.
-                unkoKi.fp_Route = Utak2Str(NetbookDS1.istFapadTicketSegment)
-                unkoKi.fp_Segments = NetbookDS1.istFapadTicketSegment.Rows.Count
+                ' Every ticket row gets the route and segment count built from its own legs, the
+                ' segment rows that carry its key. Keys count down, so DESC keeps the file's order.
+                Dim legs() As DataRow = NetbookDS1.istFapadTicketSegment.Select("fpseg_fp_UniId = " & unkoKi("fp_UniId").ToString, "fpseg_UniId DESC")
+                unkoKi.fp_Route = Utak2Str(legs)
+                unkoKi.fp_Segments = legs.Length
                 ' Each ticket triggers its own server time query, so tickets in one file can
                 ' differ by the time between queries.
                 unkoKi.fp_ImportDate = SqlGetdate()
@@ -410,7 +411,9 @@ Public Class NetBookParser
                 ElseIf In_Bookdata Then
                     If In_Flight Then
                         If In_Segment Then
-                            If In_Leg Then
+                            ' Airline and Stops may follow the Leg, as in the sample above; they go to
+                            ' the row of the Leg just read.
+                            If In_Leg Or In_Airline Or In_Stops Then
                                 If In_Class Then
                                     SegmentRow.fpseg_Class = reader.Value
                                 ElseIf In_From Then
@@ -463,8 +466,8 @@ Public Class NetBookParser
                             ElseIf In_Svc Then
                                 FareRow.fpfare_ServiceFee = CaltaVik.Globals.String2Decimal(reader.Value)
                             End If
-
-                        ElseIf In_Summary Then
+                        End If
+                    ElseIf In_Summary Then
                             If In_GTotal Then
                                 RepjegyRow.fp_GTotal = CaltaVik.Globals.String2Decimal(reader.Value)
                             ElseIf In_Tax Then
@@ -478,7 +481,7 @@ Public Class NetBookParser
                             ElseIf In_ForeignCur Then
                                 RepjegyRow.fp_curr_UniId_Foreign = CurrencyUniIdFromCode(reader.Value)
                             End If
-                        ElseIf In_LCCTax Then
+                    ElseIf In_LCCTax Then
                             ' LCCTax is read here only when it sits inside Bookdata but
                             ' outside Flight and Fare. It replaces any TAX summed from the
                             ' fares, and the same amount is added once to GTotal. Because
@@ -487,7 +490,6 @@ Public Class NetBookParser
                             RepjegyRow.fp_TAX = 0.0
                             RepjegyRow.fp_TAX = CaltaVik.Globals.String2Decimal(reader.Value)
                             RepjegyRow.fp_GTotal += RepjegyRow.fp_TAX
-                        End If
                     End If
                 ElseIf In_Payment Then
                     If In_Type Then
@@ -662,6 +664,7 @@ Public Class NetBookParser
                     ' added to the table when that Leg closes.
                     If In_Segment Then
                         SegmentRow = DirectCast(NetbookDS1.istFapadTicketSegment.NewRow, NetbookDS.istFapadTicketSegmentRow)
+                        SegmentRow.fpseg_fp_UniId = CInt(RepjegyRow("fp_UniId"))
                     End If
 
                     In_Leg = True
@@ -1049,22 +1052,22 @@ Public Class NetBookParser
     ''' one ended is chained with "-&gt;". A gap closes the previous leg with its arrival code
     ''' and a comma. Rows A→B, B→C give "A-&gt;B-&gt;C". Rows A→B, C→D give "A-&gt;B,C-&gt;D".
     ''' </summary>
-    Private Function Utak2Str(ByVal utak As NetbookDS.istFapadTicketSegmentDataTable) As String
+    Private Function Utak2Str(ByVal utak() As DataRow) As String
         Dim i As Integer
         Dim res As String
 
-        For i = 0 To utak.Rows.Count - 1
+        For i = 0 To utak.Length - 1
 
             If i > 0 Then
-                If CType(utak.Rows(i - 1).Item("fpseg_arrivalairport_UniId"), Integer) <> CType(utak.Rows(i).Item("fpseg_departureairport_UniId"), Integer) Then
-                    res += AirportCodeFromUniId(CType(utak.Rows(i - 1).Item("fpseg_arrivalairport_UniId"), Integer)) + ","
+                If CType(utak(i - 1).Item("fpseg_arrivalairport_UniId"), Integer) <> CType(utak(i).Item("fpseg_departureairport_UniId"), Integer) Then
+                    res += AirportCodeFromUniId(CType(utak(i - 1).Item("fpseg_arrivalairport_UniId"), Integer)) + ","
                 End If
             End If
-            res += AirportCodeFromUniId(CType(utak.Rows(i).Item("fpseg_departureairport_UniId"), Integer)) + "->"
+            res += AirportCodeFromUniId(CType(utak(i).Item("fpseg_departureairport_UniId"), Integer)) + "->"
         Next
 
         ' The final arrival code closes the route string.
-        If utak.Rows.Count > 0 Then res += AirportCodeFromUniId(CType(utak.Rows(utak.Rows.Count - 1).Item("fpseg_arrivalairport_UniId"), Integer))
+        If utak.Length > 0 Then res += AirportCodeFromUniId(CType(utak(utak.Length - 1).Item("fpseg_arrivalairport_UniId"), Integer))
 
         Return res
     End Function

@@ -566,6 +566,7 @@ End Function
         Me.SqlUpdateCommand4.Parameters.Add(New System.Data.SqlClient.SqlParameter("@fpseg_Stops", System.Data.SqlDbType.SmallInt, 2, "fpseg_Stops"))
         Me.SqlUpdateCommand4.Parameters.Add(New System.Data.SqlClient.SqlParameter("@fpseg_DepartureTerminal", System.Data.SqlDbType.NVarChar, 10, "fpseg_DepartureTerminal"))
         Me.SqlUpdateCommand4.Parameters.Add(New System.Data.SqlClient.SqlParameter("@fpseg_ArrivalTerminal", System.Data.SqlDbType.NVarChar, 10, "fpseg_ArrivalTerminal"))
+        Me.SqlUpdateCommand4.Parameters.Add(New System.Data.SqlClient.SqlParameter("@fpseg_Plane", System.Data.SqlDbType.NVarChar, 20, "fpseg_Plane"))
         ' The original key version locates the segment record, and @fpseg_UniId sends the current
         ' value.
         Me.SqlUpdateCommand4.Parameters.Add(New System.Data.SqlClient.SqlParameter("@Original_fpseg_UniId", System.Data.SqlDbType.Int, 4, System.Data.ParameterDirection.Input, False, CType(0, Byte), CType(0, Byte), "fpseg_UniId", System.Data.DataRowVersion.Original, Nothing))
