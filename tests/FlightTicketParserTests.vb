@@ -69,6 +69,21 @@ Public Class FlightTicketParserTests
         Assert.Equal("A12345", card.hitelkartya_elfogadokod)
     End Sub
 
+    <Fact>
+    Public Sub AmadeusAirReadsTwelveOClockAsNoonAndMidnight()
+        Dim file As String = IO.Path.GetTempFileName()
+        ' 12:05 AM and 12:45 PM for the first flight, a 12:30 PM check-in, 12:15 PM for the second.
+        IO.File.WriteAllText(file, IO.File.ReadAllText(DataFile("flightticket", "00000041.AIR")). _
+            Replace("15MAR0930 1125 15MAR", "15MAR1205A1245P15MAR").Replace(";0830 ;", ";1230P;").Replace("0515P0840P", "1215P0140P"))
+        Try
+            Dim t() As FlightTicket.Globals.Ticket = New FlightTicket.AmadeusParser(file).StartParse()
+            Assert.Equal(New Date(2024, 3, 15, 0, 5, 0), t(0).szegmensek(0).indulas)
+            Assert.Equal(New Date(2024, 3, 22, 12, 15, 0), t(0).szegmensek(1).indulas)
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
     <Theory, InlineData("hu-HU"), InlineData("en-US")>
     Public Sub GalileoMirGivesTheTicketWithFareTaxesAndPayments(ByVal culture As String)
         Dim t() As FlightTicket.Globals.Ticket = ParseUnder(culture, New FlightTicket.GalileoParser(DataFile("flightticket", "00001234.MIR")))

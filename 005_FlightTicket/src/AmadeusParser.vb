@@ -917,11 +917,14 @@ Public Class AmadeusParser
             If fields(5).IndexOf("OPEN") = -1 Then
                 ' Fixed columns of field 5: airline 0-5, flight 6-10, class of service 11-12,
                 ' booking class 13-14, day 15-16, month name 17-19, departure hour 20-21 and
-                ' minute 22-23, AM/PM flag 24. A "P" adds 12 to the hour, so 02 with P gives 14.
+                ' minute 22-23, AM/PM flag 24. A "P" adds 12 to the hour, so 02 with P gives 14;
+                ' hour 12 counts as 0 first, so 12 with P gives 12 and 12 with A gives 0.
                 ampm = fields(5)(24)
                 Select Case ampm
                     Case "P"c
-                        Indulas = Integer.Parse(fields(5).Substring(20, 2)) + 12
+                        Indulas = Integer.Parse(fields(5).Substring(20, 2)) Mod 12 + 12
+                    Case "A"c
+                        Indulas = Integer.Parse(fields(5).Substring(20, 2)) Mod 12
                     Case Else
                         Indulas = Integer.Parse(fields(5).Substring(20, 2))
                 End Select
@@ -947,7 +950,9 @@ Public Class AmadeusParser
                 ampm = fields(5)(29)
                 Select Case ampm
                     Case "P"c
-                        Indulas = Integer.Parse(fields(5).Substring(25, 2)) + 12
+                        Indulas = Integer.Parse(fields(5).Substring(25, 2)) Mod 12 + 12
+                    Case "A"c
+                        Indulas = Integer.Parse(fields(5).Substring(25, 2)) Mod 12
                     Case Else
                         Indulas = Integer.Parse(fields(5).Substring(25, 2))
                 End Select
@@ -981,7 +986,9 @@ Public Class AmadeusParser
                         ampm = fields(15)(4)
                         Select Case ampm
                             Case "P"c
-                                Indulas = Integer.Parse(fields(15).Substring(0, 2)) + 12
+                                Indulas = Integer.Parse(fields(15).Substring(0, 2)) Mod 12 + 12
+                            Case "A"c
+                                Indulas = Integer.Parse(fields(15).Substring(0, 2)) Mod 12
                             Case Else
                                 Indulas = Integer.Parse(fields(15).Substring(0, 2))
                         End Select
