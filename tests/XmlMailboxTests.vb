@@ -132,6 +132,25 @@ Public Class XmlMailboxTests
     End Sub
 
     <Fact>
+    Public Sub B2COrderListingAPercentServiceBeforeItsBaseServiceIsPricedFromTheBase()
+        If CInt(Sql("SELECT COUNT(*) FROM istServiceRule WHERE servrule_UniId = @p0", 2)) = 0 Then
+            Sql("SET IDENTITY_INSERT istServiceRule ON; INSERT INTO istServiceRule (servrule_UniId, servrule_Name) VALUES (@p0, @p1); SET IDENTITY_INSERT istServiceRule OFF", 2, "Kedvezmény")
+        End If
+        ' Without a room type, so no contingent is booked; the percent-priced one is 10% off the base.
+        Dim price As Func(Of Integer, Decimal, Boolean, Decimal, Integer) = Function(rule, gross, percentBit, percent) Insert("istServicePrice", _
+            "servprice_progserv_UniId, servprice_servrule_UniId, servprice_unittype_UniId, servprice_accomroomtype_UniId, servprice_PriceGross, servprice_PriceVAT, servprice_Margin, servprice_SupplyPrice, servprice_pricecurr_UniId, servprice_supplycurr_UniId, servprice_PricePercentBit, servprice_PricePercent", _
+            fixture.ProgServ, rule, 0, 0, gross, 0D, 0D, 0D, 1, 1, percentBit, percent)
+        Dim base As Integer = price(1, 20000D, False, 0D), off As Integer = price(2, 0D, True, 10D)
+        Dim order As String = Xml("b2c.xml").Replace("#PROGSERV#", fixture.ProgServ.ToString).Replace("#CLIENT#", "Százalék Sára").Replace("#MAIL#", "szazalek.sara@example.com").Replace("#ROOMS#", "0")
+        Dim detail As String = Text.RegularExpressions.Regex.Match(order, "<istReservationDetail>[\s\S]*?</istReservationDetail>").Value
+        Dim mail As Integer = Post(3, order.Replace(detail, detail.Replace("#SERVPRICE#", off.ToString) & detail.Replace("#SERVPRICE#", base.ToString)))
+        fixture.Invoke("ReadXmlMailbox")
+
+        Assert.Equal(CInt(Enums.XmlMailboxStatus.Success), Status(mail))
+        Assert.Equal(18000D, CDec(Sql("SELECT resdet_PriceGross FROM istReservationDetail WHERE resdet_res_TechId = @p0 AND resdet_servprice_UniId = @p1", Reservation("Százalék Sára"), off)))
+    End Sub
+
+    <Fact>
     Public Sub IndividualReservationIsImportedAndMailedToTheImportUser()
         Dim mail As Integer = Post(4, Xml("individual.xml"))
         fixture.Invoke("ReadXmlMailbox")

@@ -221,7 +221,9 @@ Public Class nu3b2cParser
         Dim totalPrice As Decimal
         Dim b2cResDetRow As B2CXML.istReservationDetailRow
         Dim baseServ As B2CXML.isvReservationService_B2CRow
-        Dim sorById As New DataView(dsB2CXML.istReservationDetail, "", "", DataViewRowState.CurrentRows)
+        ' Sorted by service rule, so the base services (rule 1) are read before the percent-priced
+        ' services that GetBaseService looks up among the rows already read.
+        Dim sorById As New DataView(dsB2CXML.istReservationDetail, "", "servrule_UniId", DataViewRowState.CurrentRows)
 
         For Each b2cResDetRow In dsB2CXML.istReservationDetail.Rows
             b2cResDetRow.servrule_UniId = dsB2CXML.isvReservationService_B2C.Select("servprice_UniId = " & b2cResDetRow.resdet_servprice_UniId.ToString)(0)("servrule_UniId")
