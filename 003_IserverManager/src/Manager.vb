@@ -339,8 +339,8 @@ Public Class Manager
 
     Private Sub Init()
         Try
-            ' A NullReferenceException in the steps below is taken to mean the configured service
-            ' or log does not exist.
+            ' A NullReferenceException, ArgumentException or InvalidOperationException in the steps
+            ' below is taken to mean the configured service or log does not exist.
             If m_ServiceSettings Is Nothing Then Return
             sc.ServiceName = m_ServiceSettings.ServiceName
 
@@ -355,7 +355,7 @@ Public Class Manager
             EventLog1.EnableRaisingEvents = True
 
             pnlServiceName.Text = m_ServiceSettings.ServiceName
-        Catch ex As NullReferenceException
+        Catch ex As Exception When TypeOf ex Is NullReferenceException OrElse TypeOf ex Is ArgumentException OrElse TypeOf ex Is InvalidOperationException
             Me.Visible = False
             MessageBox.Show(ERR_SERVICE_NOT_EXISTS, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Application.Exit()
