@@ -85,6 +85,37 @@ Public Class ServiceJobTests
     End Sub
 
     <Fact>
+    Public Sub TheUpdateTimerLeavesTheJobTimerOffWhileASlowJobRuns()
+        ' An MNB service that answers only when the test lets it, so the download job runs long.
+        Dim mnb As New Net.HttpListener
+        mnb.Prefixes.Add("http://127.0.0.1:18099/")
+        mnb.Start()
+        Dim url As Object = Sql("SELECT center_MNBUrl FROM istCenter WHERE center_SysActive = 1")
+        Sql("UPDATE istCenter SET center_MNBUrl = @p0 WHERE center_SysActive = 1", "http://127.0.0.1:18099/arfolyamok.asmx")
+        Try
+            Using fixture As New ServiceFixture()
+                Dim jobTimer As Timers.Timer = CType(fixture.Field("JobTimer"), Timers.Timer)
+                CType(fixture.Field("jobber"), IserverService.JobControl).SubmitJob(Enums.MiteniaNotifyMessageType.MNBDownload)
+                Dim asked As IAsyncResult = mnb.BeginGetContext(Nothing, Nothing)
+                Dim job As Threading.Tasks.Task = Threading.Tasks.Task.Run(Sub() fixture.Invoke("JobTimer_Elapsed", Nothing, Nothing))
+                Assert.True(asked.AsyncWaitHandle.WaitOne(30000), "the job did not call the MNB service")
+                fixture.Invoke("UpdateTimer_Elapsed", Nothing, Nothing)
+                Dim enabled As Boolean = jobTimer.Enabled
+                Dim request As Net.HttpListenerContext = mnb.EndGetContext(asked)
+                request.Response.StatusCode = 500
+                request.Response.Close()
+                job.Wait()
+                jobTimer.Enabled = False
+                CType(fixture.Field("UpdateTimer"), Timers.Timer).Enabled = False
+                Assert.False(enabled)
+            End Using
+        Finally
+            Sql("UPDATE istCenter SET center_MNBUrl = @p0 WHERE center_SysActive = 1", url)
+            mnb.Stop()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub MnbDownloadStoresTheNewRatesOnlyOnce()
         IO.File.WriteAllLines(IO.Path.Combine(Environment.GetEnvironmentVariable("TEST_WS_DATA"), "mnb-rates.txt"), New String() {"2024-01-15;EUR;1;385,12", "2024-01-15;USD;1;352,5"})
         Dim rate As Func(Of String, Object) = Function(curr) Sql("SELECT currrate_Rate / currrate_Amount FROM istCurrencyRate, istCurrency WHERE currrate_curr_UniId = curr_UniId AND currrate_SysActive = 1 AND curr_Name = @p0", curr)

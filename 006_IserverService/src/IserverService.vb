@@ -44,6 +44,8 @@ Public Class IserverService
     Private ProgramFilesPath As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ProgramFiles)
 
     Private insuranceJobSubmitted As Boolean = False
+    ''' <summary>True while JobTimer_Elapsed runs, so the watchdog leaves its timer off.</summary>
+    Private JobRunning As Boolean = False
 
     Private ctrlHost As System.Net.IPAddress
     Private ctrlPort As Integer
@@ -1101,6 +1103,7 @@ Public Class IserverService
             ' from overlapping the next 10-second tick. The Finally block switches it back on,
             ' including after the Exit Sub when the queue is empty.
             Me.JobTimer.Enabled = False
+            JobRunning = True
             sql = SQL_CENTER_SELECT
             CenterDT = Globals.ExecuteReader(sql, Nothing, Nothing, True, Nothing, -1)
             CenterDT.TableName = "istCenter"
@@ -1215,6 +1218,7 @@ Public Class IserverService
             Logger.log(ex.ToString, "JobTimer_Elapsed", EventLogEntryType.Warning, False)
             Logger.Log2Mitenia(46, ex.ToString)
         Finally
+            JobRunning = False
             JobTimer.Enabled = True
         End Try
     End Sub
@@ -1246,8 +1250,9 @@ Public Class IserverService
             ' from centerconf_CycleTimer.
             jobber.SubmitJob(Enums.MiteniaNotifyMessageType.SyncCenterConfig, "")
             UpdateTimer.Enabled = True
-            ' This acts as a watchdog: JobTimer is switched back on if it was found off.
-            If Not JobTimer.Enabled = True Then
+            ' This acts as a watchdog: JobTimer is switched back on if it was found off while no
+            ' job runs.
+            If Not JobTimer.Enabled = True AndAlso Not JobRunning Then
                 JobTimer.Enabled = True
             End If
         End Try
