@@ -221,9 +221,9 @@ Public Class ClientShellTests
     End Sub
 
     ''' <summary>Calls a protected member of a grid column, as its DataGrid does.</summary>
-    Private Shared Sub GridCall(ByVal column As Windows.Forms.DataGridColumnStyle, ByVal name As String, ByVal ParamArray args() As Object)
-        column.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, args.Select(Function(a) a.GetType()).ToArray(), Nothing).Invoke(column, args)
-    End Sub
+    Private Shared Function GridCall(ByVal column As Windows.Forms.DataGridColumnStyle, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Return column.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, args.Select(Function(a) a.GetType()).ToArray(), Nothing).Invoke(column, args)
+    End Function
 
     <Fact>
     Public Sub GridColumnsWriteOnlyTheUsersChoiceAndPaintValuesTheListLacks()
@@ -258,6 +258,13 @@ Public Class ClientShellTests
             combo.SelectedValue = 2
             GridCall(roomColumn, "Commit", rows, 0)
             Assert.Equal(2, table.Rows(0)("room"))
+            ' A name typed into an editable combo does not fit the id column; Commit says it failed.
+            roomColumn.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown
+            GridCall(roomColumn, "Edit", rows, 1, cell, False, "", True)
+            GetType(Windows.Forms.Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(combo, New Object() {New Windows.Forms.KeyPressEventArgs("H"c)})
+            combo.Text = "Hármas"
+            Assert.False(CBool(GridCall(roomColumn, "Commit", rows, 1)))
+            Assert.Equal(2, table.Rows(1)("room"))
             ' A room whose name is empty, and one the list does not hold, paint without an error.
             Using g As Drawing.Graphics = Drawing.Graphics.FromImage(picture)
                 GridCall(roomColumn, "Paint", g, cell, rows, 2)

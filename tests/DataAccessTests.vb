@@ -45,4 +45,23 @@ Public Class DataAccessTests
         End Using
     End Sub
 
+    ''' <summary>A model whose filtered load runs a stored procedure.</summary>
+    Private Class ProcedureModel
+        Inherits CaltaVik.AbstractModel
+        Public Sub New()
+            MyBase.New(New SqlClient.SqlConnection(TestEnv.ConnectionString))
+            Table = New DataTable("test")
+            FilterDataAdapter.SelectCommand.CommandType = CommandType.StoredProcedure
+            FilterDataAdapter.SelectCommand.CommandText = "testFilteredLoadSP"
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub FilteredLoadHandsAStoredProcedureTheColumnsFilterAndSort()
+        TestEnv.Sql("CREATE PROCEDURE testFilteredLoadSP @columns nvarchar(200), @filters nvarchar(200), @sort nvarchar(200) AS SELECT @columns AS cols, @filters AS filters, @sort AS sort")
+        Dim model As New ProcedureModel()
+        model.FilteredLoad("country_Code = 'HU'", "country_Code", New ArrayList From {"country_UniId", "country_Code"})
+        Assert.Equal(New Object() {"country_UniId, country_Code", "country_Code = 'HU'", "country_Code"}, model.Table.Rows(0).ItemArray)
+    End Sub
+
 End Class

@@ -133,6 +133,23 @@ Public Class FlightTicketImportTests
     End Sub
 
     <Fact>
+    Public Sub GalileoRefundOfATicketStoredAtPriceZeroIsSaved()
+        ' A copy of 00001236.MIR with its own number, then the same MIR as a refund (type R, with A23).
+        Dim mir As String = IO.File.ReadAllText(FlightTicketParserTests.DataFile("flightticket", "00001236.MIR")).Replace("1234567893", "1234567895")
+        Using fixture As ServiceFixture = StartAgent()
+            IO.File.WriteAllText(IO.Path.Combine(Crs, "00001238.MIR"), mir)
+            RunJob(fixture)
+            Sql("UPDATE istFlightTicket SET ft_Price=0, ft_PriceHUF=0 WHERE ft_Number=@p0", "1234567895")
+            IO.File.WriteAllText(IO.Path.Combine(Crs, "00001239.MIR"), mir.Replace(" YN N5NN   H", " YN N5NN   R") & vbLf & vbLf & _
+                              "A23" & vbLf & "CR:00000" & vbLf & "PF:00050000" & vbLf & "RA:00001000        00000500        HUF00002000" & vbLf)
+            RunJob(fixture)
+        End Using
+
+        Assert.True(Archived("00001239.MIR"))
+        Assert.Equal(New Object() {"R", "N"}, Tickets("1234567895").Select(Function(t) t("ft_Type")).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub VoidMirMarksTheEarlierTicketVoidAndCancelsItsInvoice()
         Dim inv As Integer
         Using fixture As ServiceFixture = StartAgent("00001236.MIR")

@@ -70,7 +70,8 @@ Public Class NetbookTests
         ' The fare adds (Total + Svc) * Num to GTotal; the Summary beside Fare sets it and the currency.
         Assert.Equal(75.49D, t.fp_GTotal)
         Assert.Equal(ids("EUR"), t.fp_curr_UniId)
-        Assert.Equal(20.5D, t.fp_TAX)
+        ' The LCCTax under Booking, as in the parser's sample, comes before the fares, which add their tax to it.
+        Assert.Equal(23.5D, t.fp_TAX)
         Assert.Equal(5D, t.fp_ServiceFee)
         Assert.Equal("BUD->LTN->BUD", t.fp_Route)
         Assert.Equal(2, t.fp_Segments)

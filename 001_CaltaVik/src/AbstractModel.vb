@@ -410,7 +410,7 @@ Public MustInherit Class AbstractModel
                 End If
             ElseIf Me.FilterDataAdapter.SelectCommand.CommandType = CommandType.StoredProcedure Then
                 Me.FilterDataAdapter.SelectCommand.Parameters.Clear()
-                Me.FilterDataAdapter.SelectCommand.Parameters.Add("@columns", CObj(columns))
+                Me.FilterDataAdapter.SelectCommand.Parameters.Add("@columns", CObj(If(columns Is Nothing OrElse columns.Count = 0, "*", String.Join(", ", columns.ToArray()))))
                 Me.FilterDataAdapter.SelectCommand.Parameters.Add("@filters", CObj(filterExpr))
                 Me.FilterDataAdapter.SelectCommand.Parameters.Add("@sort", CObj(sortExpr))
             End If

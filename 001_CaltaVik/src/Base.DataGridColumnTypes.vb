@@ -283,12 +283,13 @@ Public Class DataGridComboBoxColumn
             End If
             Me._isWritten = False
 
-            ' The value is written only when the row holds DBNull or a different value. Any error
-            ' from the comparison or the write is ignored, and Commit still returns True.
+            ' The value is written only when the row holds DBNull or a different value. An error
+            ' from the comparison or the write makes Commit return False.
             If IsDBNull(Me.GetColumnValueAtRow(dataSource, rowNum)) OrElse (Me.GetColumnValueAtRow(dataSource, rowNum) <> val) Then
                 Me.SetColumnValueAtRow(dataSource, rowNum, val)
             End If
         Catch
+            Return False
         End Try
 
         Me.Invalidate()

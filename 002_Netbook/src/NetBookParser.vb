@@ -408,7 +408,7 @@ Public Class NetBookParser
                         RepjegyRow.fp_InvoiceBill = (reader.Value = "1")
                     End If
 
-                ElseIf In_Bookdata Then
+                ElseIf In_Bookdata Or In_LCCTax Then
                     If In_Flight Then
                         If In_Segment Then
                             ' Airline and Stops may follow the Leg, as in the sample above; they go to
@@ -482,11 +482,12 @@ Public Class NetBookParser
                                 RepjegyRow.fp_curr_UniId_Foreign = CurrencyUniIdFromCode(reader.Value)
                             End If
                     ElseIf In_LCCTax Then
-                            ' LCCTax is read here only when it sits inside Bookdata but
-                            ' outside Flight and Fare. It replaces any TAX summed from the
-                            ' fares, and the same amount is added once to GTotal. Because
-                            ' GTotal is added to rather than set, the result depends on
-                            ' whether fares or a Summary GTotal came before it.
+                            ' LCCTax is read outside Flight and Fare, inside Bookdata or
+                            ' directly under Booking as in the sample. It replaces any TAX
+                            ' summed from the fares before it (fares after it add theirs), and
+                            ' the same amount is added once to GTotal. Because GTotal is added
+                            ' to rather than set, the result depends on whether fares or a
+                            ' Summary GTotal came before it.
                             RepjegyRow.fp_TAX = 0.0
                             RepjegyRow.fp_TAX = CaltaVik.Globals.String2Decimal(reader.Value)
                             RepjegyRow.fp_GTotal += RepjegyRow.fp_TAX

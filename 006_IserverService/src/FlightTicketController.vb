@@ -995,8 +995,9 @@ Public Class FlightTicketController
                                                 Note_price = sql_command.ExecuteScalar
                                                 ' The refund price is converted with the original
                                                 ' record's HUF rate, so 80 at 400 HUF per unit gives
-                                                ' 32000.
-                                                Note_price_huf = Note_price * (CDbl(aktualisxft.Item("ft_PriceHUF")) / CDbl(aktualisxft.Item("ft_Price")))
+                                                ' 32000. A stored price of 0 gives no rate, and the HUF
+                                                ' price stays 0.
+                                                If CDbl(aktualisxft.Item("ft_Price")) <> 0 Then Note_price_huf = Note_price * (CDbl(aktualisxft.Item("ft_PriceHUF")) / CDbl(aktualisxft.Item("ft_Price")))
                                                 If aktualisxft.Item("ft_inv_UniId") > 0 Then ' notice:
                                                     Select Case crs
                                                         Case Enums.SupportedCRS.Amadeus
