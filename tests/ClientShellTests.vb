@@ -253,15 +253,16 @@ Public Class ClientShellTests
             Assert.False(table.Rows(1).HasVersion(DataRowVersion.Proposed))
             ' A letter typed into the list-only combo picks a room; its id is written, not its name.
             Dim combo As Windows.Forms.ComboBox = CType(GetType(DataGridComboBoxColumn).GetField("myCombo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(roomColumn), Windows.Forms.ComboBox)
+            Dim typeKey As Action(Of Char) = Sub(key) GetType(Windows.Forms.Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(combo, New Object() {New Windows.Forms.KeyPressEventArgs(key)})
             GridCall(roomColumn, "Edit", rows, 0, cell, False, "", True)
-            GetType(Windows.Forms.Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(combo, New Object() {New Windows.Forms.KeyPressEventArgs("K"c)})
+            typeKey("K"c)
             combo.SelectedValue = 2
             GridCall(roomColumn, "Commit", rows, 0)
             Assert.Equal(2, table.Rows(0)("room"))
             ' A name typed into an editable combo does not fit the id column; Commit says it failed.
             roomColumn.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown
             GridCall(roomColumn, "Edit", rows, 1, cell, False, "", True)
-            GetType(Windows.Forms.Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(combo, New Object() {New Windows.Forms.KeyPressEventArgs("H"c)})
+            typeKey("H"c)
             combo.Text = "Hármas"
             Assert.False(CBool(GridCall(roomColumn, "Commit", rows, 1)))
             Assert.Equal(2, table.Rows(1)("room"))
